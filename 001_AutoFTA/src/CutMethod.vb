@@ -145,7 +145,7 @@ Public Class CutMethod
         vEvent.Cutset = New BoolSet
         Dim lChildEvents As List(Of FTEvent) = mFTA.getChildEvents(vEvent.ID)
         Select Case vEvent.Gate
-            Case GateType.或门
+            Case GateType.与门
                 ' With a single child no operator runs, so Absorb acts on the child's own BoolSet
                 ' object.
                 vEvent.Cutset = lChildEvents(0).Cutset
@@ -153,7 +153,7 @@ Public Class CutMethod
                     vEvent.Cutset = vEvent.Cutset * lChildEvents(lIndex).Cutset
                 Next
                 vEvent.Cutset.Absorb()
-            Case GateType.与门
+            Case GateType.或门
                 vEvent.Cutset = lChildEvents(0).Cutset
                 For lIndex = 1 To lChildEvents.Count - 1
                     vEvent.Cutset = vEvent.Cutset & lChildEvents(lIndex).Cutset
@@ -190,7 +190,7 @@ Public Class CutMethod
                     vEvent.Cutset = vEvent.Cutset & lTempBool
                 Next
                 vEvent.Cutset.Absorb()
-            Case GateType.禁门 '禁门禁事件
+            Case GateType.顺序与门
                 vEvent.Cutset = lChildEvents(0).Cutset
                 For lIndex = 1 To lChildEvents.Count - 1
                     vEvent.Cutset = vEvent.Cutset * lChildEvents(lIndex).Cutset
@@ -201,7 +201,7 @@ Public Class CutMethod
                 lCutsetTemp.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
                 vEvent.Cutset = vEvent.Cutset * lCutsetTemp
                 vEvent.Cutset.Absorb()
-            Case GateType.条件或门    '条件或门条件事件结果为原事件
+            Case GateType.禁门    '禁门条件事件结果为原事件
                 vEvent.Cutset = lChildEvents(0).Cutset
                 Dim lCutsetTemp As New BoolSet
                 lCutsetTemp.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
@@ -210,7 +210,7 @@ Public Class CutMethod
             Case GateType.未探明事件
                 vEvent.Cutset = New BoolSet
                 vEvent.Cutset.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
-            Case GateType.转换门
+            Case GateType.转移门
                 ' The event named by TranferText must come earlier in Sequence. Its lists are
                 ' copied so the two events do not share list objects.
                 Dim lTranferEvent As FTEvent = mFTA.FTObject.getEvent(vEvent.TranferText)
@@ -219,7 +219,7 @@ Public Class CutMethod
                     Dim vValue As New List(Of Integer)(vCutSet)
                     vEvent.Cutset.Add(vValue)
                 Next
-            Case GateType.基本事件
+            Case GateType.底事件
                 vEvent.Cutset = New BoolSet
                 vEvent.Cutset.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
         End Select
@@ -231,13 +231,13 @@ Public Class CutMethod
         Dim lChildEvents As List(Of FTEvent) = mFTA.getChildEvents(vEvent.ID)
 
         Select Case vEvent.Gate
-            Case GateType.或门
+            Case GateType.与门
                 vEvent.Cutset = lChildEvents(0).Cutset
                 For lIndex = 1 To lChildEvents.Count - 1
                     vEvent.Cutset = vEvent.Cutset * lChildEvents(lIndex).Cutset
                 Next
                 vEvent.Cutset.Absorb()
-            Case GateType.与门
+            Case GateType.或门
                 vEvent.Cutset = lChildEvents(0).Cutset
                 For lIndex = 1 To lChildEvents.Count - 1
                     vEvent.Cutset = vEvent.Cutset & lChildEvents(lIndex).Cutset
@@ -269,7 +269,7 @@ Public Class CutMethod
                     vEvent.Cutset = vEvent.Cutset & lTempBool
                 Next
                 vEvent.Cutset.Absorb()
-            Case GateType.禁门 '禁门禁事件
+            Case GateType.顺序与门
                 vEvent.Cutset = lChildEvents(0).Cutset
                 For lIndex = 1 To lChildEvents.Count - 1
                     vEvent.Cutset = vEvent.Cutset * lChildEvents(lIndex).Cutset
@@ -278,7 +278,7 @@ Public Class CutMethod
                 lCutsetTemp.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
                 vEvent.Cutset = vEvent.Cutset * lCutsetTemp
                 vEvent.Cutset.Absorb()
-            Case GateType.条件或门    '条件或门条件事件结果为原事件
+            Case GateType.禁门    '禁门条件事件结果为原事件
                 vEvent.Cutset = lChildEvents(0).Cutset
                 Dim lCutsetTemp As New BoolSet
                 lCutsetTemp.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
@@ -287,14 +287,14 @@ Public Class CutMethod
             Case GateType.未探明事件
                 vEvent.Cutset = New BoolSet
                 vEvent.Cutset.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
-            Case GateType.转换门
+            Case GateType.转移门
                 Dim lTranferEvent As FTEvent = mFTA.FTObject.getEvent(vEvent.TranferText)
                 vEvent.Cutset = New BoolSet
                 For Each vCutSet As List(Of Integer) In lTranferEvent.Cutset
                     Dim vValue As New List(Of Integer)(vCutSet)
                     vEvent.Cutset.Add(vValue)
                 Next
-            Case GateType.基本事件
+            Case GateType.底事件
                 vEvent.Cutset = New BoolSet
                 vEvent.Cutset.Add(New List(Of Integer)(New Integer() {vEvent.ID}))
         End Select

@@ -27,7 +27,7 @@ Public Class frmCutResult
                 Dim _id As Integer = _cut.Item(i)
                 If _id > 0 Then
                     Dim _evt As FTEvent = fta.FTObject.getEvent(_id)
-                    If _evt.Gate = GateType.Basic Or _evt.Gate = GateType.Transfer Then
+                    If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
                         If i < _cut.Count - 1 Then
                             text = text & _evt.Text & " , "
                         Else
@@ -40,18 +40,18 @@ Public Class frmCutResult
                             text = text & _evt.conditionText
                         End If
                     End If
-                    If _evt.Gate = GateType.Basic Or _evt.Gate = GateType.Transfer Then
+                    If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
                         ' Once sum is NaN it stays NaN, so one unknown probability blanks the
                         ' whole row.
                         If _evt.Prob >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
-                    ElseIf _evt.Gate = GateType.Undeveloped Or _evt.Gate = GateType.House Then
-                        If _evt.ConditionProb >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
+                    ElseIf _evt.Gate = GateType.顺序与门 Or _evt.Gate = GateType.禁门 Then
+                        If _evt.ConditionProb >= 0 Then sum *= _evt.ConditionProb Else sum = Double.NaN
                     End If
                 Else
                     ' Negative ids are looked up by their absolute value, and only basic or
-                    ' transfer events get the "-" prefix.
+                    ' undeveloped events get the "-" prefix.
                     Dim _evt As FTEvent = fta.FTObject.getEvent(-_id)
-                    If _evt.Gate = GateType.Basic Or _evt.Gate = GateType.Transfer Then
+                    If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
                         If i < _cut.Count - 1 Then
                             text = text & "-" & _evt.Text & " , "
                         Else
@@ -64,10 +64,10 @@ Public Class frmCutResult
                             text = text & _evt.conditionText
                         End If
                     End If
-                    If _evt.Gate = GateType.Basic Or _evt.Gate = GateType.Transfer Then
+                    If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
                         If _evt.Prob >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
-                    ElseIf _evt.Gate = GateType.Undeveloped Or _evt.Gate = GateType.House Then
-                        If _evt.ConditionProb >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
+                    ElseIf _evt.Gate = GateType.顺序与门 Or _evt.Gate = GateType.禁门 Then
+                        If _evt.ConditionProb >= 0 Then sum *= _evt.ConditionProb Else sum = Double.NaN
                     End If
                 End If
             Next

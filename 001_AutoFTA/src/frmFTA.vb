@@ -74,7 +74,7 @@ Public Class frmFTA
                 .Cells(3).Value = mEvent.Com
                 mShapeNode = Me.FtaControl1.getShapeNode(mEvent.ID)
                 ' These event types get no independence value, so their fifth cell stays empty.
-                If mEvent.Gate = GateType.Customer_Event Or mEvent.Gate = GateType.Switch_Event Or mEvent.Gate = GateType.Logical_Switch Then
+                If mEvent.Gate = GateType.底事件 Or mEvent.Gate = GateType.转移门 Or mEvent.Gate = GateType.未探明事件 Then
                     'label 标记事件输入到标记事件，不能位于同一层，不能计互斥
                 Else
                     If FtaControl1.IsIndependentTree(mShapeNode) = True Then

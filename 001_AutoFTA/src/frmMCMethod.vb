@@ -20,7 +20,7 @@ Public Class frmMCMethod
         For i = 0 To mMethod.InputProbs.Count - 1
             Dim aEvent As FTAControl.FTEvent = mFTA.FTObject.getEvent(mMethod.InputProbs.Keys(i))
             gridBottoms.Rows(i).HeaderCell.Value = (i + 1).ToString
-            If aEvent.Gate = GateType.AndEvent Or aEvent.Gate = GateType.OrEvent Then
+            If aEvent.Gate = GateType.底事件 Or aEvent.Gate = GateType.未探明事件 Then
                 gridBottoms.Rows(i).Cells(0).Value = aEvent.Text
                 ' A negative stored probability means none was entered, so the cell stays empty
                 ' and validInput will ask for it.

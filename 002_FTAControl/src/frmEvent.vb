@@ -449,9 +449,9 @@ Public Class frmEvent
                     txtConditionName.Text = mEvent.conditionText
                 End If
             Case 7
-                ' The event at index 1 of Events is treated as the top event and can never become
+                ' The event at index 0 of Events is the top event and can never become
                 ' a leaf type.
-                If mEvent Is mFTA.FTObject.Events(1) Then
+                If mEvent Is mFTA.FTObject.Events(0) Then
                     MsgBox("顶事件无法切换为底事件", MsgBoxStyle.Information, "警告")
                     Me.comGate.Text = gatetext
                     Exit Sub
@@ -476,7 +476,7 @@ Public Class frmEvent
                 panConditon.Visible = False
                 panTransfer.Visible = False
             Case 9
-                If mEvent Is mFTA.FTObject.Events(1) Then
+                If mEvent Is mFTA.FTObject.Events(0) Then
                     MsgBox("顶事件无法切换为转移门", MsgBoxStyle.Information, "警告")
                     Me.comGate.Text = gatetext
                     Exit Sub
@@ -495,7 +495,7 @@ Public Class frmEvent
                     panTransfer.Dock = DockStyle.Fill
                 End If
             Case 10
-                If mEvent Is mFTA.FTObject.Events(1) Then
+                If mEvent Is mFTA.FTObject.Events(0) Then
                     MsgBox("顶事件无法切换为未探明事件", MsgBoxStyle.Information, "警告")
                     Me.comGate.Text = gatetext
                     Exit Sub
