@@ -2,8 +2,8 @@ Imports FTAControl
 
 ''' <summary>
 ''' 主窗口：工程树、菜单、工具条和状态栏；故障树窗口与结果窗口是它的 MDI 子窗口。
-''' 当前工程是工程树中选中节点所属的工程（激活故障树窗口时选中它的节点），
-''' 当前故障树是激活的故障树窗口，当前方法是工程树中选中的方法。
+''' 当前工程是工程树中选中节点所属的工程（激活故障树窗口时选中它的节点；没有选中节点时
+''' 是当前故障树的工程），当前故障树是激活的故障树窗口，当前方法是工程树中选中的方法。
 ''' </summary>
 Public Class frmMain
 
@@ -42,6 +42,7 @@ Public Class frmMain
 
     Private Function CurrentProject() As Project
         Dim vNode As TreeNode = TreeView1.SelectedNode
+        If vNode Is Nothing Then vNode = FindNode(CurrentFTA())
         If vNode Is Nothing Then Return Nothing
         Do While vNode.Parent IsNot Nothing
             vNode = vNode.Parent
@@ -585,7 +586,9 @@ Public Class frmMain
         closeMethodForm(vMethod)
         vMethod.Project.Methods.Remove(vMethod)
         vMethod.Project.HasSaved = False
-        FindNode(vMethod).Remove()
+        Dim vNode As TreeNode = FindNode(vMethod)
+        TreeView1.SelectedNode = vNode.Parent
+        vNode.Remove()
         SetMethodResultBtn()
     End Sub
 

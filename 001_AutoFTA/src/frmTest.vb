@@ -42,7 +42,17 @@ Public Class frmTest
         Dim vOccured As List(Of Integer) = New List(Of Integer)
         Dim vUnoccured As List(Of Integer) = New List(Of Integer)
         vicm = prj.getMethod(comFTA.Text, comMethod.Text)
+        Dim sens As Integer = If(RadioButton1.Checked, 0, If(RadioButton2.Checked, 1, If(RadioButton3.Checked, 2, -1)))
+        Dim sensValues As Dictionary(Of Integer, Double) = If(sens = 0, vicm.StruSens, If(sens = 1, vicm.ProbSens, vicm.ProbSensRel))
+        Dim fta As FTAControl.FTAControl = prj.getfrmFTA(comFTA.Text).FtaControl1
+        Dim n As Integer = 0
+        TextBox1.Clear()
         Do
+            Dim id As Integer = getMaxEventID(vicm, vOccured, vUnoccured, sens)
+            If id = 0 Then Exit Do
+            n += 1
+            TextBox1.AppendText(n & "  " & fta.FTObject.getEvent(id).Text & "  " & sensValues(id) & vbCrLf)
+            vUnoccured.Add(id)
         Loop
     End Sub
 

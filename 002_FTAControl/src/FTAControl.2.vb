@@ -13,7 +13,7 @@ Partial Public Class FTAControl
     Public Sub Load(ByVal element As XElement)
         Dim node As XElement = element
         Diagram1.LoadFromString(node.Element("Graph").Value)
-        unitlength = CInt(node.Element("UnitLength").Value)
+        unitlength = CSng(node.Element("UnitLength").Value)
         EventHeight = CInt(node.Element("EventHeight").Value)
         GateHeight = CInt(node.Element("GateHeight").Value)
         GateWidth = CInt(node.Element("GateWidth").Value)

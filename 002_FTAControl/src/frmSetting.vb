@@ -168,6 +168,7 @@ Public Class frmSetting
         mFTA.Diagram1.DiagramStyle.FontFamily = "宋体"
         mFTA.Diagram1.DiagramStyle.FontSize = 9
         mFTA.Diagram1.DiagramStyle.FontStyle = FontStyle.Regular
+        mfont = New Font("宋体", 9, FontStyle.Regular, GraphicsUnit.Point)
 
         lblFontName.Text = "宋体"
         lblFontSize.Text = 9

@@ -51,10 +51,21 @@ Namespace MindFusion.Diagramming
         ' Pixels per millimetre at 96 dpi, the scale of CreateImage and of the view at zoom 100.
         Friend Const PixelsPerUnit As Single = 96 / 25.4F
 
-        ' The whole document area (Bounds) as a picture at 96 dpi.
+        ' The area drawn and shown: Bounds, grown to hold every node (as AutoResize.AllDirections
+        ' lets the document grow).
+        Friend Function DrawnArea() As RectangleF
+            Dim area = Bounds
+            For Each node In NodeList
+                area = RectangleF.Union(area, node.Bounds)
+            Next
+            Return area
+        End Function
+
+        ' The whole document area (DrawnArea) as a picture at 96 dpi.
         Public Function CreateImage() As Image
-            Dim width = Math.Max(1, CInt(Math.Ceiling(Bounds.Width * PixelsPerUnit)))
-            Dim height = Math.Max(1, CInt(Math.Ceiling(Bounds.Height * PixelsPerUnit)))
+            Dim area = DrawnArea()
+            Dim width = Math.Max(1, CInt(Math.Ceiling(area.Width * PixelsPerUnit)))
+            Dim height = Math.Max(1, CInt(Math.Ceiling(area.Height * PixelsPerUnit)))
             Dim image As New Bitmap(width, height)
             Using g = Graphics.FromImage(image)
                 g.SmoothingMode = SmoothingMode.AntiAlias
@@ -65,13 +76,14 @@ Namespace MindFusion.Diagramming
         End Function
 
         ' Draws the diagram, with the selected nodes marked if markSelection; the caller's transform
-        ' maps millimetres, counted from the top left of Bounds, to the device.
+        ' maps millimetres, counted from the top left of DrawnArea, to the device.
         Friend Sub Draw(g As Graphics, markSelection As Boolean)
-            g.TranslateTransform(-Bounds.X, -Bounds.Y)
+            Dim area = DrawnArea()
+            g.TranslateTransform(-area.X, -area.Y)
             Using back As New System.Drawing.SolidBrush(BackBrush.Color)
-                g.FillRectangle(back, Bounds)
+                g.FillRectangle(back, area)
             End Using
-            If ShowGrid Then DrawGrid(g)
+            If ShowGrid Then DrawGrid(g, area)
             For Each link In LinkList
                 DrawLink(g, link)
             Next
@@ -88,20 +100,20 @@ Namespace MindFusion.Diagramming
                     Next
                 End Using
             End If
-            g.TranslateTransform(Bounds.X, Bounds.Y)
+            g.TranslateTransform(area.X, area.Y)
         End Sub
 
-        Private Sub DrawGrid(g As Graphics)
+        Private Sub DrawGrid(g As Graphics, area As RectangleF)
             If GridSizeX <= 0 OrElse GridSizeY <= 0 Then Return
             Using grid As New System.Drawing.Pen(Color.Gainsboro, 0)
-                Dim x = CSng(Math.Ceiling(Bounds.Left / GridSizeX)) * GridSizeX
-                While x <= Bounds.Right
-                    g.DrawLine(grid, x, Bounds.Top, x, Bounds.Bottom)
+                Dim x = CSng(Math.Ceiling(area.Left / GridSizeX)) * GridSizeX
+                While x <= area.Right
+                    g.DrawLine(grid, x, area.Top, x, area.Bottom)
                     x += GridSizeX
                 End While
-                Dim y = CSng(Math.Ceiling(Bounds.Top / GridSizeY)) * GridSizeY
-                While y <= Bounds.Bottom
-                    g.DrawLine(grid, Bounds.Left, y, Bounds.Right, y)
+                Dim y = CSng(Math.Ceiling(area.Top / GridSizeY)) * GridSizeY
+                While y <= area.Bottom
+                    g.DrawLine(grid, area.Left, y, area.Right, y)
                     y += GridSizeY
                 End While
             End Using

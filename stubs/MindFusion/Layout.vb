@@ -47,6 +47,7 @@ Namespace MindFusion.Diagramming.Layout
                 Measure(top, children, widths)
                 Place(top, top.Bounds.X + top.Bounds.Width / 2, top.Bounds.Y, children, widths)
             Next
+            diagram.RaiseChanged()
         End Sub
 
         ' Finds each node's children (each node once) and the width of its subtree.

@@ -115,6 +115,8 @@ Namespace MindFusion.Diagramming
         Public Event SelectionChanged As EventHandler
         Public Event DrawNode As EventHandler(Of DrawNodeEventArgs)
         Public Event LinkCreated As EventHandler(Of LinkEventArgs)
+        ' Raised whenever something drawn changes, for the views to repaint.
+        Friend Event Changed As EventHandler
 
         ' Held only, for the designer.
         Public Property AllowLinksRepeat As Boolean
@@ -135,7 +137,16 @@ Namespace MindFusion.Diagramming
         Public ReadOnly Property NodeEffects As New List(Of EmbossEffect)
 
         ' The document area, in millimetres.
-        Public Property Bounds As RectangleF = New RectangleF(0, 0, 210, 297)
+        Public Property Bounds As RectangleF
+            Get
+                Return mBounds
+            End Get
+            Set(value As RectangleF)
+                mBounds = value
+                RaiseChanged()
+            End Set
+        End Property
+        Private mBounds As New RectangleF(0, 0, 210, 297)
         Public Property BackBrush As MindFusion.Drawing.Brush = New MindFusion.Drawing.SolidBrush(Color.White)
         Public ReadOnly Property DiagramStyle As New Style()
         Public ReadOnly Property DiagramLinkStyle As New LinkStyle()
@@ -143,6 +154,15 @@ Namespace MindFusion.Diagramming
         Public Property GridSizeX As Single = 10
         Public Property GridSizeY As Single = 10
         Public Property ShowGrid As Boolean
+            Get
+                Return mShowGrid
+            End Get
+            Set(value As Boolean)
+                mShowGrid = value
+                RaiseChanged()
+            End Set
+        End Property
+        Private mShowGrid As Boolean
         Public Property AlignToGrid As Boolean = True
 
         Public ReadOnly Property Nodes As DiagramNodeCollection
@@ -193,7 +213,12 @@ Namespace MindFusion.Diagramming
         End Sub
 
         Friend Sub RaiseSelectionChanged()
+            RaiseChanged()
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+        End Sub
+
+        Friend Sub RaiseChanged()
+            RaiseEvent Changed(Me, EventArgs.Empty)
         End Sub
 
         Friend Sub RaiseDrawNode(graphics As Graphics)
@@ -221,6 +246,7 @@ Namespace MindFusion.Diagramming
                 link.Destination.IncomingList.Remove(link)
             Next
             node.Detach()
+            RaiseChanged()
             If wasSelected Then RaiseSelectionChanged()
         End Sub
     End Class
@@ -236,6 +262,7 @@ Namespace MindFusion.Diagramming
         Public Function CreateShapeNode(x As Single, y As Single, width As Single, height As Single) As ShapeNode
             Dim node As New ShapeNode(owner, New RectangleF(x, y, width, height))
             owner.NodeList.Add(node)
+            owner.RaiseChanged()
             Return node
         End Function
 
@@ -244,6 +271,7 @@ Namespace MindFusion.Diagramming
             owner.LinkList.Add(link)
             origin.OutgoingList.Add(link)
             destination.IncomingList.Add(link)
+            owner.RaiseChanged()
             Return link
         End Function
     End Class
@@ -363,6 +391,7 @@ Namespace MindFusion.Diagramming
                 Dim dx = value.X - mBounds.X
                 Dim dy = value.Y - mBounds.Y
                 mBounds = value
+                Owner.RaiseChanged()
                 If mSubordinateGroup Is Nothing OrElse (dx = 0 AndAlso dy = 0) Then Return
                 For Each attached In mSubordinateGroup.Attached
                     Dim b = attached.Bounds
@@ -394,6 +423,13 @@ Namespace MindFusion.Diagramming
             moved.Add(Me)
             Owner.NodeList.RemoveAll(Function(n) moved.Contains(n))
             Owner.NodeList.AddRange(moved)
+            Owner.RaiseChanged()
+        End Sub
+
+        ' Sets a field that changes the drawing, and has the views repaint.
+        Protected Sub SetDrawn(Of T)(ByRef field As T, value As T)
+            field = value
+            Owner.RaiseChanged()
         End Sub
 
         Private Shared Sub CollectAttached(node As DiagramNode, into As List(Of DiagramNode))
@@ -413,17 +449,73 @@ Namespace MindFusion.Diagramming
             MyBase.New(owner, bounds)
         End Sub
 
-        Public Property Shape As Shape = Shapes.Rectangle
-        Public Property Text As String = ""
+        Public Property Shape As Shape
+            Get
+                Return mShape
+            End Get
+            Set(value As Shape)
+                SetDrawn(mShape, value)
+            End Set
+        End Property
+        Private mShape As Shape = Shapes.Rectangle
+        Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(value As String)
+                SetDrawn(mText, value)
+            End Set
+        End Property
+        Private mText As String = ""
         Public Property ToolTip As String = ""
         Public Property Transparent As Boolean
+            Get
+                Return mTransparent
+            End Get
+            Set(value As Boolean)
+                SetDrawn(mTransparent, value)
+            End Set
+        End Property
+        Private mTransparent As Boolean
         ' Nothing means: the diagram's style (Brush, font) or a thin black pen.
         Public Property Pen As MindFusion.Drawing.Pen
+            Get
+                Return mPen
+            End Get
+            Set(value As MindFusion.Drawing.Pen)
+                SetDrawn(mPen, value)
+            End Set
+        End Property
+        Private mPen As MindFusion.Drawing.Pen
         Public Property Brush As MindFusion.Drawing.Brush
+            Get
+                Return mBrush
+            End Get
+            Set(value As MindFusion.Drawing.Brush)
+                SetDrawn(mBrush, value)
+            End Set
+        End Property
+        Private mBrush As MindFusion.Drawing.Brush
         Public Property Font As Font
+            Get
+                Return mFont
+            End Get
+            Set(value As Font)
+                SetDrawn(mFont, value)
+            End Set
+        End Property
+        Private mFont As Font
         Public Property HandlesStyle As HandlesStyle
         ' Degrees, clockwise about the centre of Bounds.
         Public Property RotationAngle As Single
+            Get
+                Return mRotationAngle
+            End Get
+            Set(value As Single)
+                SetDrawn(mRotationAngle, value)
+            End Set
+        End Property
+        Private mRotationAngle As Single
     End Class
 
     Public Class DiagramLink
@@ -438,6 +530,15 @@ Namespace MindFusion.Diagramming
         Public ReadOnly Property Origin As DiagramNode
         Public ReadOnly Property Destination As DiagramNode
         Public Property Pen As MindFusion.Drawing.Pen
+            Get
+                Return mPen
+            End Get
+            Set(value As MindFusion.Drawing.Pen)
+                mPen = value
+                owner.RaiseChanged()
+            End Set
+        End Property
+        Private mPen As MindFusion.Drawing.Pen
         Public Property Locked As Boolean
         Public Property IgnoreLayout As Boolean
 
@@ -445,6 +546,7 @@ Namespace MindFusion.Diagramming
         Public Sub ZBottom(withAttached As Boolean)
             owner.LinkList.Remove(Me)
             owner.LinkList.Insert(0, Me)
+            owner.RaiseChanged()
         End Sub
     End Class
 

@@ -77,6 +77,7 @@ Namespace MindFusion.Diagramming
                 Next
                 If master.SubordinateGroup IsNot Nothing Then master.SubordinateGroup.AutoDeleteItems = CBool(element.Attribute("AutoDeleteItems"))
             Next
+            RaiseChanged()
         End Sub
 
         ' Ids are Integers (all FTAControl gives).
