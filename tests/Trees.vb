@@ -48,6 +48,15 @@ Friend Module Trees
         Return g1
     End Function
 
+    ''' <summary>BuildSample with p(X1) = 0.1, p(X2) = 0.2, p(X3) = 0.05, as the event dialog sets them; returns G1.</summary>
+    Function BuildSampleWithProbs(fta As FTAControl.FTAControl) As ShapeNode
+        Dim g1 = BuildSample(fta)
+        fta.FTObject.getEvent("X1").Prob = 0.1
+        fta.FTObject.getEvent("X2").Prob = 0.2
+        fta.FTObject.getEvent("X3").Prob = 0.05
+        Return g1
+    End Function
+
     ''' <summary>Each cut set as its sorted event texts joined by commas, the sets sorted.</summary>
     Function Describe(fta As FTAControl.FTAControl, sets As List(Of List(Of Integer))) As String
         Return String.Join(" ", sets.Select(Function(c) String.Join(",", c.Select(Function(id) If(id < 0, "-", "") & fta.FTObject.getEvent(Math.Abs(id)).Text).OrderBy(Function(t) t))).OrderBy(Function(t) t))

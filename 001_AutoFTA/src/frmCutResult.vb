@@ -65,9 +65,9 @@ Public Class frmCutResult
                         End If
                     End If
                     If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
-                        If _evt.Prob >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
+                        If _evt.Prob >= 0 Then sum *= 1 - _evt.Prob Else sum = Double.NaN
                     ElseIf _evt.Gate = GateType.顺序与门 Or _evt.Gate = GateType.禁门 Then
-                        If _evt.ConditionProb >= 0 Then sum *= _evt.ConditionProb Else sum = Double.NaN
+                        If _evt.ConditionProb >= 0 Then sum *= 1 - _evt.ConditionProb Else sum = Double.NaN
                     End If
                 End If
             Next
