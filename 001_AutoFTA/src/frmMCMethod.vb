@@ -252,6 +252,8 @@ Public Class frmMCMethod
     Private Sub gridBottoms_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles gridBottoms.EditingControlShowing
         '   将当前单元格右键菜单设定为mnuPop
         e.Control.ContextMenuStrip = mnuPop
+        '   清除编辑控件自带的右键菜单（Mono下其优先于mnuPop显示）
+        e.Control.ContextMenu = Nothing
     End Sub
 
     Private Sub mnuApplyForward_Click(sender As Object, e As EventArgs) Handles mnuApplyForward.Click
