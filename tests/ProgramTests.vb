@@ -325,6 +325,28 @@ Public Class ProgramTests
         Assert.Empty(prj.Methods)
     End Sub
 
+    ' 向后应用 copies the text typed into the open 发生概率 cell (Mono's editor never marks it dirty).
+    <Fact>
+    Public Sub CopyValueMenu_CopiesTheTextTypedIntoTheOpenCell_InBothDialogs()
+        Dim tree As frmFTA = Nothing
+        SampleProject(tree)
+        For Each menu In {main.mnuProb, main.mnuMC}
+            tree.Activate()
+            Dim below As New List(Of String)
+            Answer(Of Form)(Sub() menu.PerformClick(),
+                Sub(dlg)
+                    Dim grid = CType(dlg.Controls.Find("gridBottoms", True)(0), DataGridView)
+                    grid.CurrentCell = grid.Rows(0).Cells(1)
+                    grid.BeginEdit(True)
+                    grid.EditingControl.Text = "0.7"
+                    grid.EditingControl.ContextMenuStrip.Items(1).PerformClick()
+                    below.AddRange(grid.Rows.Cast(Of DataGridViewRow)().Skip(1).Select(Function(r) CStr(r.Cells(1).Value)))
+                End Sub)
+            Assert.NotEmpty(below)
+            Assert.All(below, Sub(v) Assert.Equal("0.7", v))
+        Next
+    End Sub
+
     ' ---- issue 6: heuristic diagnosis ----
 
     <Fact>

@@ -257,6 +257,7 @@ Public Class frmMCMethod
     End Sub
 
     Private Sub mnuApplyForward_Click(sender As Object, e As EventArgs) Handles mnuApplyForward.Click
+        gridBottoms.CommitEdit(DataGridViewDataErrorContexts.Commit)
         '   向前复制
         Dim rowIndex As Integer
         rowIndex = gridBottoms.CurrentCell.RowIndex
@@ -270,6 +271,7 @@ Public Class frmMCMethod
     End Sub
 
     Private Sub mnuApplyBackward_Click(sender As Object, e As EventArgs) Handles mnuApplyBackward.Click
+        gridBottoms.CommitEdit(DataGridViewDataErrorContexts.Commit)
         '   向后复制
         Dim rowIndex As Integer
         rowIndex = gridBottoms.CurrentCell.RowIndex
@@ -283,6 +285,7 @@ Public Class frmMCMethod
     End Sub
 
     Private Sub mnuApplyAll_Click(sender As Object, e As EventArgs) Handles mnuApplyAll.Click
+        gridBottoms.CommitEdit(DataGridViewDataErrorContexts.Commit)
         '   向前向后复制
         Dim rowIndex As Integer
         rowIndex = gridBottoms.CurrentCell.RowIndex

@@ -197,6 +197,7 @@ Public Class frmProbMethod
     End Sub
 
     Private Sub mnuApply_Click(sender As Object, e As EventArgs) Handles mnuApplyForward.Click, mnuApplyBackward.Click, mnuApplyAll.Click
+        gridBottoms.CommitEdit(DataGridViewDataErrorContexts.Commit)
         '   向前复制、向后复制、全部复制；当前行保持原值
         Dim rowIndex As Integer = gridBottoms.CurrentCell.RowIndex
         Dim temp As String = gridBottoms.CurrentCell.Value
