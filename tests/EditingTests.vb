@@ -233,6 +233,7 @@ Public Class EditingTests
                        End Sub)
         Assert.Equal(30, gate.Bounds.Width)
         Assert.True(fta.Diagram1.ShowGrid)
+        fta.Font = New Font(fta.Font.FontFamily, 12)
 
         Dialogs.Answer(AddressOf fta.ClickSetting,
                        Sub(f)
@@ -242,6 +243,7 @@ Public Class EditingTests
                        End Sub)
         Assert.Equal(40, gate.Bounds.Width)
         Assert.False(fta.Diagram1.ShowGrid)
+        Assert.Equal(9.0F, fta.Font.Size)
     End Sub
 
     <Fact>

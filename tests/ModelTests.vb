@@ -63,10 +63,12 @@ Public Class ModelTests
         BuildSample(fta)
         fta.xspace = 25
         fta.pencolor = Color.Red
+        fta.Font = New Font(fta.Font.FontFamily, 10.5F)
         Dim copy = NewControl()
         copy.Load(fta.Save())
         Assert.Equal(25, copy.xspace)
         Assert.Equal(Color.Red.ToArgb, copy.pencolor.ToArgb)
+        Assert.Equal(10.5F, copy.Font.Size)
         Assert.Equal(fta.FTObject.Events.Select(Function(e) e.Text & e.Gate.ToString), copy.FTObject.Events.Select(Function(e) e.Text & e.Gate.ToString))
         For Each ev In fta.FTObject.Events
             Assert.Equal(fta.getChildEvents(ev.ID).Select(Function(c) c.ID), copy.getChildEvents(ev.ID).Select(Function(c) c.ID))

@@ -41,15 +41,11 @@ Public Class ProgramTests
     End Function
 
     ' Runs show and answers its first dialog (a T) with reply; an exception there closes the
-    ' dialog and is thrown here. Further windows get the answers in more. The dialog, which the
-    ' program leaves undisposed, is disposed: Mono's finalizer of a double-buffered control fails
-    ' once the display is gone, and the run would end with an error.
+    ' dialog and is thrown here. Further windows get the answers in more.
     Private Shared Function Answer(Of T As Form)(show As Action, reply As Action(Of T), ParamArray more As Action(Of Form)()) As List(Of String)
         Dim failure As ExceptionDispatchInfo = Nothing
-        Dim dialog As Form = Nothing
         Dim first As Action(Of Form) =
             Sub(f)
-                dialog = f
                 Try
                     reply(CType(f, T))
                 Catch ex As Exception
@@ -58,7 +54,6 @@ Public Class ProgramTests
                 If f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
             End Sub
         Dim seen = Dialogs.Answer(show, {first}.Concat(more).ToArray())
-        If dialog IsNot Nothing Then dialog.Dispose()
         If failure IsNot Nothing Then failure.Throw()
         Return seen
     End Function
@@ -204,6 +199,9 @@ Public Class ProgramTests
         Dim orCut = CType(NewMethod(orTree, main.mnuCut), CutMethod)
         orCut.Execute()
         Assert.Equal("X1 X2", Describe(orTree.FtaControl1, orCut.CutSet))
+        ' The probability overload ends its run too.
+        orCut.Execute(New Dictionary(Of Integer, Double))
+        Assert.False(orCut.isSolving)
     End Sub
 
     <Fact>
@@ -240,6 +238,11 @@ Public Class ProgramTests
         Assert.Equal(10000, mc.Times)
         mc.Execute()
         Assert.InRange(mc.EventProbs(1), 0.059, 0.079)
+        ' A target other than the top event alone (the top renamed after the method was made).
+        mc.SelectEvents("顶事件") = False
+        mc.SelectEvents("事件1") = True
+        mc.Execute()
+        Assert.InRange(mc.EventProbs(2), 0.01, 0.03)
     End Sub
 
     <Fact>
@@ -284,6 +287,13 @@ Public Class ProgramTests
         Assert.Equal(mc.EventProbs, mc2.EventProbs)
         Assert.Equal(mc.StruSens, mc2.StruSens)
         Assert.Equal(mc.ProbSens, mc2.ProbSens)
+
+        ' Without importance the event probabilities are saved and loaded all the same.
+        prob.IsSens = False
+        prob.Execute()
+        copy = New Project
+        copy.Load(XElement.Parse(prj.Save().ToString()))
+        Assert.Equal(prob.EventProbs, CType(copy.Methods(1), ProbMethod).EventProbs)
     End Sub
 
     <Fact>

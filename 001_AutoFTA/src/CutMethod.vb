@@ -67,6 +67,7 @@ Public Class CutMethod
                 Exit Sub
             End If
         Next
+        isSolving = False
     End Sub
     Public Overrides Function ContainResult() As Boolean
         ' Nothing and an empty set both count as no result.
@@ -79,7 +80,8 @@ Public Class CutMethod
     Public Overrides Function Edit() As DialogResult
         Dim lForm As New frmCutMethod
         lForm.mMethod = Me
-        Return lForm.ShowDialog
+        Edit = lForm.ShowDialog
+        lForm.Dispose()
     End Function
     Public Overrides Sub Load(ByVal vElement As XElement)
         With vElement

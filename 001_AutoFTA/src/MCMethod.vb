@@ -37,7 +37,8 @@ Public Class MCMethod
 
         mEdit.mMethod = Me
 
-        Return mEdit.ShowDialog()
+        Edit = mEdit.ShowDialog()
+        mEdit.Dispose()
     End Function
 
     ''' <summary>
@@ -175,15 +176,18 @@ Public Class MCMethod
         End If
         StruSens.Clear()
         ProbSens.Clear()
-        For Each obj In InputProbs.Keys
-            ' This is the share of samples with this input failed in which event 1 also failed. It
-            ' is never above 1. An input that never failed gives 0/0, which is NaN.
-            StruSens.Add(obj, TopFailureTime(obj) / InputFailureTime(obj))
+        ' Both importances are taken against event 1, so they stay empty when it was not sampled.
+        If EventProbs.ContainsKey(1) Then
+            For Each obj In InputProbs.Keys
+                ' This is the share of samples with this input failed in which event 1 also failed. It
+                ' is never above 1. An input that never failed gives 0/0, which is NaN.
+                StruSens.Add(obj, TopFailureTime(obj) / InputFailureTime(obj))
 
-            ' This must run before the normalising loop below, while EventProbs(1) is still a raw
-            ' hit count. It needs event 1 to be selected, or the lookup throws.
-            ProbSens.Add(obj, TopFailureTime(obj) / EventProbs(1))
-        Next
+                ' This must run before the normalising loop below, while EventProbs(1) is still a raw
+                ' hit count.
+                ProbSens.Add(obj, TopFailureTime(obj) / EventProbs(1))
+            Next
+        End If
         For i As Integer = 0 To n - 1
             If SelectEvents.Values(i) Then
                 Events = mFTA.FTObject.getEvent(SelectEvents.Keys(i))

@@ -162,7 +162,8 @@ Partial Public Class ProbMethod
         Dim frm As New frmProbMethod
         ' The dialog receives this instance, not a copy.
         frm.mMethod = Me
-        Return frm.ShowDialog()
+        Edit = frm.ShowDialog()
+        frm.Dispose()
 
     End Function
     ''' <summary>
@@ -199,11 +200,11 @@ Partial Public Class ProbMethod
             ' condition.
             If mContainResult Then
                 Prob = .Element("TopProb").Value
+                EventProbs.Clear()
+                For Each element As XElement In .Element("EventProbs").Elements
+                    EventProbs.Add(element.Element("K").Value, element.Element("V").Value)
+                Next
                 If IsSens Then
-                    EventProbs.Clear()
-                    For Each element As XElement In .Element("EventProbs").Elements
-                        EventProbs.Add(element.Element("K").Value, element.Element("V").Value)
-                    Next
                     StruSens.Clear()
                     For Each element As XElement In .Element("StruSens").Elements
                         StruSens.Add(element.Element("K").Value, element.Element("V").Value)

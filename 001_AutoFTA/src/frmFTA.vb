@@ -86,6 +86,7 @@ Public Class frmFTA
             End With
         Next
         mfrmFTAGrid.ShowDialog()
+        mfrmFTAGrid.Dispose()
     End Sub
 
 End Class

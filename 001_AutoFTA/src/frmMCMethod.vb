@@ -198,9 +198,8 @@ Public Class frmMCMethod
             MsgBox("请输入仿真分析次数", MsgBoxStyle.Exclamation, "警告")
             Return False
         End If
-        ' Under late binding the text is converted to Double before comparing, so "0" and "-5" are
-        ' rejected here.
-        If txtTimes.Text <= 0 Then
+        ' The count is rounded as it is saved, so "0", "-5" and "0.3" are rejected here.
+        If CInt(CDbl(txtTimes.Text)) <= 0 Then
             MsgBox("仿真分析次数应大于0", MsgBoxStyle.Exclamation, "警告")
             Return False
         End If

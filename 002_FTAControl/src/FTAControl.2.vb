@@ -130,8 +130,11 @@ Partial Public Class FTAControl
     Public Sub SavePicture(ByVal vFileName As String, ByVal vformat As System.Drawing.Imaging.ImageFormat)
         Dim img As System.Drawing.Image = CType(Me.Diagram1.CreateImage(), Image)
         ' The image format comes from vformat, not from the file name's extension.
-        img.Save(vFileName, vformat)
-        img.Dispose()
+        Try
+            img.Save(vFileName, vformat)
+        Finally
+            img.Dispose()
+        End Try
     End Sub
 
     '与门大小，10*Me.unitlength x 10*Me.unitlength，并支持转动

@@ -297,7 +297,7 @@ Partial Public Class FTAControl
         Dim fontFamily As String = element.Element("Name").Value
         ' A missing Name, Size, Style or Unit child makes Element return Nothing, and reading its
         ' Value then throws, so the Font element must hold all four.
-        Dim fontSize As Integer = element.Element("Size").Value
+        Dim fontSize As Single = element.Element("Size").Value
         Dim fontStays As System.Drawing.FontStyle
         Dim fontUnit As GraphicsUnit
         ' If parsing fails, the variable keeps its zero value (FontStyle.Regular,

@@ -125,6 +125,7 @@ Public Class frmEvent
             Me.txtConditionName.Enabled = False
             Me.txtk.Enabled = False
             Me.txtTransfer.Enabled = False
+            Me.btnTransfer.Enabled = False
         End If
     End Sub
 
