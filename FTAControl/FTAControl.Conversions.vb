@@ -11,8 +11,8 @@ Partial Public Class FTAControl
         ' by w frame, with an event box at the top and a gate at the bottom, and it keeps its
         ' centre.
         Dim subnode As ShapeNode
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             ' Removes only attached nodes that have no Id, which are the parts these methods
@@ -20,15 +20,15 @@ Partial Public Class FTAControl
             ' removal because changing the collection inside For Each breaks the enumerator, and
             ' it stops when a full pass removes nothing.
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -71,7 +71,7 @@ Partial Public Class FTAControl
         ' automatic layout.
         subnode.Locked = True
         subnode.IgnoreLayout = True
-        subnode.Text = vNode_text.Text
+        subnode.Text = vEvent.Text
 
         ' gw is a percentage of gh, not of w: GateHeight 50 and GateWidth 80 with w 20 give gh 10
         ' and gw 8.
@@ -81,24 +81,24 @@ Partial Public Class FTAControl
 
         '门节点
 
-        Dim gateNode_logic As ShapeNode
+        Dim gateNode As ShapeNode
         ' Centred horizontally with its bottom on the frame bottom, then shifted down by
-        ' getBeziter(0.5) times gh, which only the XOR gate does.
-        gateNode_logic = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh + getBeziter(0.5) * gh, gw, gh)
-        gateNode_logic.Shape = getShape("异或门")
-        gateNode_logic.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        gateNode_logic.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        gateNode_logic.AttachTo(vNode, AttachToNode.BottomCenter)
-        gateNode_logic.Locked = True
+        ' getBezier(0.5) times gh, which only the XOR gate does.
+        gateNode = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh + getBezier(0.5) * gh, gw, gh)
+        gateNode.Shape = getShape("异或门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        gateNode.Locked = True
         ' MasterGroup exists only after AttachTo, so this has to follow it; deleting vNode then
         ' deletes the attached parts as well.
-        gateNode_logic.MasterGroup.AutoDeleteItems = True
-        gateNode_logic.IgnoreLayout = True
-        gateNode_logic.Text = "XOR"
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        gateNode.Text = "XOR"
 
         Dim link As DiagramLink
         ' The link joins the event box to the gate below it.
-        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode_logic)
+        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -114,20 +114,20 @@ Partial Public Class FTAControl
     Public Function ToKN(ByVal vNode As ShapeNode) As ShapeNode
         ' Same layout as ToXOR, but with a voting gate labelled r/N and no downward shift.
         Dim subnode As ShapeNode
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -159,7 +159,7 @@ Partial Public Class FTAControl
         subnode.AttachTo(vNode, AttachToNode.BottomCenter)
         subnode.Locked = True
         subnode.IgnoreLayout = True
-        subnode.Text = vNode_text.Text
+        subnode.Text = vEvent.Text
 
         gh = (GateHeight / 100) * w
         gw = (GateWidth / 100) * gh
@@ -167,20 +167,20 @@ Partial Public Class FTAControl
 
         '门节点
 
-        Dim gateNode_logic As ShapeNode
+        Dim gateNode As ShapeNode
         ' The gate's bottom lands on the frame bottom: (y + w - gh) + gh = y + w.
-        gateNode_logic = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
-        gateNode_logic.Shape = getShape("表决门")
-        gateNode_logic.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        gateNode_logic.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        gateNode_logic.AttachTo(vNode, AttachToNode.BottomCenter)
-        gateNode_logic.Locked = True
-        gateNode_logic.MasterGroup.AutoDeleteItems = True
-        gateNode_logic.IgnoreLayout = True
-        gateNode_logic.Text = "r/N"
+        gateNode = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
+        gateNode.Shape = getShape("表决门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        gateNode.Text = "r/N"
 
         Dim link As DiagramLink
-        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode_logic)
+        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -198,20 +198,20 @@ Partial Public Class FTAControl
         ' Builds an event box with an AND gate, plus a condition box to the right of the gate that
         ' is linked to it.
         Dim subnode As ShapeNode
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -244,46 +244,46 @@ Partial Public Class FTAControl
         subnode.AttachTo(vNode, AttachToNode.BottomCenter)
         subnode.Locked = True
         subnode.IgnoreLayout = True
-        subnode.Text = vNode_text.Text
+        subnode.Text = vEvent.Text
 
 
         gh = (GateHeight / 100) * w
         gw = (GateWidth / 100) * gh
 
         '创建触发条件
-        Dim newCondition As ShapeNode
-        newCondition = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
-        newCondition.Shape = getShape("与门")
-        newCondition.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        newCondition.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        newCondition.AttachTo(vNode, AttachToNode.BottomCenter)
-        newCondition.Locked = True
-        newCondition.MasterGroup.AutoDeleteItems = True
-        newCondition.IgnoreLayout = True
+        Dim gateNode As ShapeNode
+        gateNode = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
+        gateNode.Shape = getShape("与门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
 
 
-        Dim newEvent As ShapeNode
+        Dim conditionNode As ShapeNode
         ' x + w puts the condition box just past the frame's right edge, the same size as the gate
         ' and aligned with its bottom.
-        newEvent = Diagram1.Factory.CreateShapeNode(x + w, y + w - gh, gw, gh)
-        newEvent.Shape = Shapes.Rectangle
-        newEvent.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        newEvent.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        newEvent.AttachTo(vNode, AttachToNode.BottomCenter)
-        newEvent.Locked = True
-        newEvent.MasterGroup.AutoDeleteItems = True
-        newEvent.IgnoreLayout = True
+        conditionNode = Diagram1.Factory.CreateShapeNode(x + w, y + w - gh, gw, gh)
+        conditionNode.Shape = Shapes.Rectangle
+        conditionNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        conditionNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        conditionNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        conditionNode.Locked = True
+        conditionNode.MasterGroup.AutoDeleteItems = True
+        conditionNode.IgnoreLayout = True
         ' The condition box shows the event's conditionText, not its main text.
-        newEvent.Text = vNode_text.conditionText
+        conditionNode.Text = vEvent.conditionText
 
         Dim link As DiagramLink
-        link = Diagram1.Factory.CreateDiagramLink(subnode, newCondition)
+        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
 
         ' The second link joins the gate to the condition box.
-        link = Diagram1.Factory.CreateDiagramLink(newCondition, newEvent)
+        link = Diagram1.Factory.CreateDiagramLink(gateNode, conditionNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -301,20 +301,20 @@ Partial Public Class FTAControl
 
         ' Inhibit form: like ToSAnd, but the gate is a Decision2 shape turned 270 degrees.
         Dim subnode As ShapeNode
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -347,47 +347,47 @@ Partial Public Class FTAControl
         subnode.AttachTo(vNode, AttachToNode.BottomCenter)
         subnode.Locked = True
         subnode.IgnoreLayout = True
-        subnode.Text = vNode_text.Text
+        subnode.Text = vEvent.Text
 
 
         gh = (GateHeight / 100) * w
         gw = (GateWidth / 100) * gh
 
         '创建触发条件
-        Dim newCondition As ShapeNode
+        Dim gateNode As ShapeNode
         ' Width and height are swapped because the shape is rotated about its centre, so the
         ' visible gate is gw wide and gh tall. The centre lands at x + w / 2, y + w - gh / 2,
         ' which puts the visible bottom on the frame bottom. With w 20, gh 10 and gw 8, the
         ' unrotated box is 10 by 8 at x + 5, y + 11.
-        newCondition = Diagram1.Factory.CreateShapeNode(x + (w - gh) / 2, y + w - (gh + gw) / 2, gh, gw)
-        newCondition.Shape = Shapes.Decision2
-        newCondition.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        newCondition.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        newCondition.RotationAngle = 270
-        newCondition.AttachTo(vNode, AttachToNode.BottomCenter)
-        newCondition.Locked = True
-        newCondition.MasterGroup.AutoDeleteItems = True
-        newCondition.IgnoreLayout = True
+        gateNode = Diagram1.Factory.CreateShapeNode(x + (w - gh) / 2, y + w - (gh + gw) / 2, gh, gw)
+        gateNode.Shape = Shapes.Decision2
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.RotationAngle = 270
+        gateNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
 
 
-        Dim newEvent As ShapeNode
-        newEvent = Diagram1.Factory.CreateShapeNode(x + w, y + w - gh, gw, gh)
-        newEvent.Shape = Shapes.Rectangle
-        newEvent.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        newEvent.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        newEvent.AttachTo(vNode, AttachToNode.BottomCenter)
-        newEvent.Locked = True
-        newEvent.MasterGroup.AutoDeleteItems = True
-        newEvent.IgnoreLayout = True
-        newEvent.Text = vNode_text.conditionText
+        Dim conditionNode As ShapeNode
+        conditionNode = Diagram1.Factory.CreateShapeNode(x + w, y + w - gh, gw, gh)
+        conditionNode.Shape = Shapes.Rectangle
+        conditionNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        conditionNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        conditionNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        conditionNode.Locked = True
+        conditionNode.MasterGroup.AutoDeleteItems = True
+        conditionNode.IgnoreLayout = True
+        conditionNode.Text = vEvent.conditionText
 
         Dim link As DiagramLink
-        link = Diagram1.Factory.CreateDiagramLink(subnode, newCondition)
+        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
 
-        link = Diagram1.Factory.CreateDiagramLink(newCondition, newEvent)
+        link = Diagram1.Factory.CreateDiagramLink(gateNode, conditionNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -404,20 +404,20 @@ Partial Public Class FTAControl
     Public Function ToBottom(ByVal vNode As ShapeNode) As ShapeNode
         ' Basic event: the node itself is redrawn as a filled circle with its own text and no
         ' attached parts.
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -430,7 +430,7 @@ Partial Public Class FTAControl
         Dim y As Single = vNode.Bounds.Top + vNode.Bounds.Height / 2
         x = x - w / 2
         y = y - w / 2
-        vNode.Text = vNode_text.Text
+        vNode.Text = vEvent.Text
         vNode.Bounds = New RectangleF(x, y, w, w)
         ' Transparent is reset here because the gate forms leave it True.
         vNode.Transparent = False
@@ -448,20 +448,20 @@ Partial Public Class FTAControl
     Public Function ToMiddle(ByVal vNode As ShapeNode) As ShapeNode
         ' Plain intermediate event: an event box over an unlabelled rectangle gate.
         Dim subnode As ShapeNode
-        Dim vNode_text As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim visExist As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         '先删除附着子图
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                visExist = False
+                removed = False
                 For Each tmpnode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If tmpnode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(tmpnode)
-                        visExist = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If visExist = False Then
+                If removed = False Then
                     Exit Do
                 End If
             Loop
@@ -492,25 +492,25 @@ Partial Public Class FTAControl
         subnode.AttachTo(vNode, AttachToNode.BottomCenter)
         subnode.Locked = True
         subnode.IgnoreLayout = True
-        subnode.Text = vNode_text.Text
+        subnode.Text = vEvent.Text
 
         gh = (GateHeight / 100) * w
         gw = (GateWidth / 100) * gh
 
 
         '门节点
-        Dim gateNode_logic As ShapeNode
-        gateNode_logic = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
-        gateNode_logic.Shape = Shapes.Rectangle
-        gateNode_logic.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        gateNode_logic.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        gateNode_logic.AttachTo(vNode, AttachToNode.BottomCenter)
-        gateNode_logic.Locked = True
-        gateNode_logic.MasterGroup.AutoDeleteItems = True
-        gateNode_logic.IgnoreLayout = True
+        Dim gateNode As ShapeNode
+        gateNode = Diagram1.Factory.CreateShapeNode(x + (w - gw) / 2, y + w - gh, gw, gh)
+        gateNode.Shape = Shapes.Rectangle
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(vNode, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
 
         Dim link As DiagramLink
-        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode_logic)
+        link = Diagram1.Factory.CreateDiagramLink(subnode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True

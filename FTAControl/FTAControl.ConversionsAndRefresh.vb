@@ -13,50 +13,50 @@ Partial Public Class FTAControl
     Public Function ToTransfer(ByRef vNode As ShapeNode) As ShapeNode
         Dim tNode As ShapeNode
         Dim gNode As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim havanother As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         ' Drops every attached node without an Id. The box and gate from an earlier redraw carry
         ' no Id, so repeated calls replace them instead of stacking. Attached nodes that have an
         ' Id are kept.
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         ' The For Each is left after each removal and the scan restarts, so it
                         ' never goes on over a collection that just changed. The Do ends after a
                         ' pass that removes nothing.
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
-        Dim centerx, centery As Single
-        Dim GateWidth As Single
-        Dim GateHeight As Single
+        Dim x, y As Single
+        Dim shapeW As Single
+        Dim shapeH As Single
         Dim templink As DiagramLink
         ' The holder is a square of side 10 * unitlength centred on the old bounds. With
         ' unitlength 5 and old bounds (0, 0, 100, 60), the centre is (50, 30) and the new bounds
         ' are (25, 5, 50, 50).
-        GateHeight = Me.unitlength * 10
-        GateWidth = GateHeight
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateWidth / 2
-        centery = centery - GateHeight / 2
-        vNode.Bounds = New RectangleF(centerx, centery, GateWidth, GateHeight)
+        shapeH = Me.unitlength * 10
+        shapeW = shapeH
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - shapeW / 2
+        y = y - shapeH / 2
+        vNode.Bounds = New RectangleF(x, y, shapeW, shapeH)
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Rectangle
         vNode.Transparent = True
         vNode.Text = Nothing
-        GateWidth = GateHeight
+        shapeW = shapeH
         ' EventHeight is a percentage of the square side. EventHeight 40 with unitlength 5 gives a
         ' 50 x 20 event box at the holder's top-left corner.
-        GateHeight = EventHeight / 100 * (10 * Me.unitlength)
-        tNode = Diagram1.Factory.CreateShapeNode(centerx, centery, GateWidth, GateHeight)
+        shapeH = EventHeight / 100 * (10 * Me.unitlength)
+        tNode = Diagram1.Factory.CreateShapeNode(x, y, shapeW, shapeH)
         tNode.Pen = New Pen(pencolor, penWidth)
         tNode.Brush = New SolidBrush(brushcolor)
         tNode.Shape = Shapes.Rectangle
@@ -65,17 +65,16 @@ Partial Public Class FTAControl
         tNode.AttachTo(vNode, AttachToNode.BottomLeft)
         tNode.Locked = True
         tNode.IgnoreLayout = True
-        tNode.Text = FTEventTp.Text
+        tNode.Text = vEvent.Text
 
-        ' Me. is needed here because the locals GateHeight and GateWidth shadow the control's
-        ' settings of the same name. Height is Me.GateHeight percent of the square side, and width
-        ' is Me.GateWidth percent of that height. With unitlength 5, GateHeight 60 and GateWidth
-        ' 80, the gate is 30 high and 24 wide.
-        GateHeight = Me.GateHeight / 100 * (10 * Me.unitlength)
-        GateWidth = Me.GateWidth / 100 * GateHeight
-        ' Centred horizontally and bottom-aligned in the holder: x = centerx + (50 - 24) / 2 =
-        ' centerx + 13, and y = centery + 50 - 30 = centery + 20.
-        gNode = Diagram1.Factory.CreateShapeNode(centerx + (10 * Me.unitlength - GateWidth) / 2, centery + 10 * Me.unitlength - GateHeight, GateWidth, GateHeight)
+        ' Height is Me.GateHeight percent of the square side, and width is Me.GateWidth percent of
+        ' that height. With unitlength 5, GateHeight 60 and GateWidth 80, the gate is 30 high and 24
+        ' wide.
+        shapeH = Me.GateHeight / 100 * (10 * Me.unitlength)
+        shapeW = Me.GateWidth / 100 * shapeH
+        ' Centred horizontally and bottom-aligned in the holder: its left is x + (50 - 24) / 2 =
+        ' x + 13, and its top is y + 50 - 30 = y + 20.
+        gNode = Diagram1.Factory.CreateShapeNode(x + (10 * Me.unitlength - shapeW) / 2, y + 10 * Me.unitlength - shapeH, shapeW, shapeH)
         gNode.Shape = Shapes.Alternative
         gNode.Pen = New Pen(pencolor, penWidth)
         gNode.Brush = New SolidBrush(brushcolor)
@@ -98,32 +97,32 @@ Partial Public Class FTAControl
     ''' leftovers from an earlier redraw.
     ''' </summary>
     Public Function ToUnknown(ByVal vNode As ShapeNode) As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim havanother As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
-        Dim GateSize As Single
-        Dim centerx, centery As Single
+        Dim nodeSize As Single
+        Dim x, y As Single
         ' BottomWidth is a percentage of 10 * unitlength. BottomWidth 60 with unitlength 5 gives a
         ' 30 x 30 diamond centred on the old bounds.
-        GateSize = BottomWidth * 10 * Me.unitlength / 100
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateSize / 2
-        centery = centery - GateSize / 2
-        vNode.Text = FTEventTp.Text
-        vNode.Bounds = New RectangleF(centerx, centery, GateSize, GateSize)
+        nodeSize = BottomWidth * 10 * Me.unitlength / 100
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - nodeSize / 2
+        y = y - nodeSize / 2
+        vNode.Text = vEvent.Text
+        vNode.Bounds = New RectangleF(x, y, nodeSize, nodeSize)
         vNode.Transparent = False
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Decision
@@ -138,41 +137,41 @@ Partial Public Class FTAControl
     Public Function RefreshAnd(ByRef vNode As ShapeNode) As ShapeNode
         Dim tNode As ShapeNode
         Dim gNode As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
 
-        Dim havanother As Boolean = False
+        Dim removed As Boolean = False
         ' Same cleanup as ToTransfer: only attached nodes without an Id are removed.
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
 
-        Dim GateWidth As Single
-        Dim GateHeight As Single
+        Dim shapeW As Single
+        Dim shapeH As Single
         Dim templink As DiagramLink
-        Dim centerx, centery As Single
-        GateHeight = Me.unitlength * 10
-        GateWidth = GateHeight
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateWidth / 2
-        centery = centery - GateHeight / 2
-        vNode.Bounds = New RectangleF(centerx, centery, GateWidth, GateHeight)
+        Dim x, y As Single
+        shapeH = Me.unitlength * 10
+        shapeW = shapeH
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - shapeW / 2
+        y = y - shapeH / 2
+        vNode.Bounds = New RectangleF(x, y, shapeW, shapeH)
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Rectangle
         vNode.Transparent = True
-        GateWidth = GateHeight
-        GateHeight = EventHeight / 100 * (10 * Me.unitlength)
-        tNode = Diagram1.Factory.CreateShapeNode(centerx, centery, GateWidth, GateHeight)
+        shapeW = shapeH
+        shapeH = EventHeight / 100 * (10 * Me.unitlength)
+        tNode = Diagram1.Factory.CreateShapeNode(x, y, shapeW, shapeH)
         tNode.Pen = New Pen(pencolor, penWidth)
         tNode.Brush = New SolidBrush(brushcolor)
         tNode.Shape = Shapes.Rectangle
@@ -180,12 +179,11 @@ Partial Public Class FTAControl
 
         tNode.Locked = True
         tNode.IgnoreLayout = True
-        tNode.Text = FTEventTp.Text
+        tNode.Text = vEvent.Text
 
-        ' Me. reads the control's settings, not the shadowing locals.
-        GateHeight = Me.GateHeight / 100 * (10 * Me.unitlength)
-        GateWidth = Me.GateWidth / 100 * GateHeight
-        gNode = Diagram1.Factory.CreateShapeNode(centerx + (10 * Me.unitlength - GateWidth) / 2, centery + 10 * Me.unitlength - GateHeight, GateWidth, GateHeight)
+        shapeH = Me.GateHeight / 100 * (10 * Me.unitlength)
+        shapeW = Me.GateWidth / 100 * shapeH
+        gNode = Diagram1.Factory.CreateShapeNode(x + (10 * Me.unitlength - shapeW) / 2, y + 10 * Me.unitlength - shapeH, shapeW, shapeH)
         gNode.Shape = getShape("与门")
         gNode.Pen = New Pen(pencolor, penWidth)
         gNode.Brush = New SolidBrush(brushcolor)
@@ -210,40 +208,40 @@ Partial Public Class FTAControl
     Public Function RefreshOR(ByVal vNode As ShapeNode) As ShapeNode
         Dim tNode As ShapeNode
         Dim gNode As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
 
-        Dim havanother As Boolean = False
+        Dim removed As Boolean = False
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
 
-        Dim GateWidth As Single
-        Dim GateHeight As Single
+        Dim shapeW As Single
+        Dim shapeH As Single
         Dim templink As DiagramLink
-        Dim centerx, centery As Single
-        GateHeight = Me.unitlength * 10
-        GateWidth = GateHeight
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateWidth / 2
-        centery = centery - GateHeight / 2
-        vNode.Bounds = New RectangleF(centerx, centery, GateWidth, GateHeight)
+        Dim x, y As Single
+        shapeH = Me.unitlength * 10
+        shapeW = shapeH
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - shapeW / 2
+        y = y - shapeH / 2
+        vNode.Bounds = New RectangleF(x, y, shapeW, shapeH)
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Rectangle
         vNode.Transparent = True
-        GateWidth = GateHeight
-        GateHeight = EventHeight / 100 * (10 * Me.unitlength)
-        tNode = Diagram1.Factory.CreateShapeNode(centerx, centery, GateWidth, GateHeight)
+        shapeW = shapeH
+        shapeH = EventHeight / 100 * (10 * Me.unitlength)
+        tNode = Diagram1.Factory.CreateShapeNode(x, y, shapeW, shapeH)
         tNode.Pen = New Pen(pencolor, penWidth)
         tNode.Brush = New SolidBrush(brushcolor)
         tNode.Shape = Shapes.Rectangle
@@ -251,13 +249,13 @@ Partial Public Class FTAControl
 
         tNode.Locked = True
         tNode.IgnoreLayout = True
-        tNode.Text = FTEventTp.Text
+        tNode.Text = vEvent.Text
 
-        GateHeight = Me.GateHeight / 100 * (10 * Me.unitlength)
-        GateWidth = Me.GateWidth / 100 * GateHeight
-        ' Unlike AND and NOT, the gate is moved down by getBeziter(0.5) times its own height, so
+        shapeH = Me.GateHeight / 100 * (10 * Me.unitlength)
+        shapeW = Me.GateWidth / 100 * shapeH
+        ' Unlike AND and NOT, the gate is moved down by getBezier(0.5) times its own height, so
         ' it is not bottom-aligned with the holder when that factor is nonzero.
-        gNode = Diagram1.Factory.CreateShapeNode(centerx + (10 * Me.unitlength - GateWidth) / 2, centery + 10 * Me.unitlength - GateHeight + getBeziter(0.5) * GateHeight, GateWidth, GateHeight)
+        gNode = Diagram1.Factory.CreateShapeNode(x + (10 * Me.unitlength - shapeW) / 2, y + 10 * Me.unitlength - shapeH + getBezier(0.5) * shapeH, shapeW, shapeH)
         gNode.Shape = getShape("或门")
         gNode.Pen = New Pen(pencolor, penWidth)
         gNode.Brush = New SolidBrush(brushcolor)
@@ -279,40 +277,40 @@ Partial Public Class FTAControl
     Public Function RefreshNot(ByVal vNode As ShapeNode) As ShapeNode
         Dim tNode As ShapeNode
         Dim gNode As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
 
-        Dim havanother As Boolean = False
+        Dim removed As Boolean = False
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
 
-        Dim GateWidth As Single
-        Dim GateHeight As Single
+        Dim shapeW As Single
+        Dim shapeH As Single
         Dim templink As DiagramLink
-        Dim centerx, centery As Single
-        GateHeight = Me.unitlength * 10
-        GateWidth = GateHeight
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateWidth / 2
-        centery = centery - GateHeight / 2
-        vNode.Bounds = New RectangleF(centerx, centery, GateWidth, GateHeight)
+        Dim x, y As Single
+        shapeH = Me.unitlength * 10
+        shapeW = shapeH
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - shapeW / 2
+        y = y - shapeH / 2
+        vNode.Bounds = New RectangleF(x, y, shapeW, shapeH)
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Rectangle
         vNode.Transparent = True
-        GateWidth = GateHeight
-        GateHeight = EventHeight / 100 * (10 * Me.unitlength)
-        tNode = Diagram1.Factory.CreateShapeNode(centerx, centery, GateWidth, GateHeight)
+        shapeW = shapeH
+        shapeH = EventHeight / 100 * (10 * Me.unitlength)
+        tNode = Diagram1.Factory.CreateShapeNode(x, y, shapeW, shapeH)
         tNode.Pen = New Pen(pencolor, penWidth)
         tNode.Brush = New SolidBrush(brushcolor)
         tNode.Shape = Shapes.Rectangle
@@ -320,11 +318,11 @@ Partial Public Class FTAControl
 
         tNode.Locked = True
         tNode.IgnoreLayout = True
-        tNode.Text = FTEventTp.Text
+        tNode.Text = vEvent.Text
 
-        GateHeight = Me.GateHeight / 100 * (10 * Me.unitlength)
-        GateWidth = Me.GateWidth / 100 * GateHeight
-        gNode = Diagram1.Factory.CreateShapeNode(centerx + (10 * Me.unitlength - GateWidth) / 2, centery + 10 * Me.unitlength - GateHeight, GateWidth, GateHeight)
+        shapeH = Me.GateHeight / 100 * (10 * Me.unitlength)
+        shapeW = Me.GateWidth / 100 * shapeH
+        gNode = Diagram1.Factory.CreateShapeNode(x + (10 * Me.unitlength - shapeW) / 2, y + 10 * Me.unitlength - shapeH, shapeW, shapeH)
 
         gNode.Shape = getShape("非门")
 
@@ -343,46 +341,46 @@ Partial Public Class FTAControl
     End Function
 
     ''' <summary>
-    ''' Same layout as RefreshOR, including the getBeziter(0.5) downward offset, with an XOR gate
+    ''' Same layout as RefreshOR, including the getBezier(0.5) downward offset, with an XOR gate
     ''' symbol.
     ''' </summary>
     Public Function RefreshXOR(ByVal vNode As ShapeNode) As ShapeNode
         Dim tNode As ShapeNode
         Dim gNode As ShapeNode
-        Dim FTEventTp As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
 
-        Dim havanother As Boolean = False
+        Dim removed As Boolean = False
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                havanother = False
+                removed = False
                 For Each FNode As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If FNode.Id Is Nothing Then
                         Diagram1.Nodes.Remove(FNode)
-                        havanother = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If Not havanother Then Exit Do
+                If Not removed Then Exit Do
             Loop
         End If
 
-        Dim GateWidth As Single
-        Dim GateHeight As Single
+        Dim shapeW As Single
+        Dim shapeH As Single
         Dim templink As DiagramLink
-        Dim centerx, centery As Single
-        GateHeight = Me.unitlength * 10
-        GateWidth = GateHeight
-        centerx = vNode.Bounds.Left + vNode.Bounds.Width / 2
-        centery = vNode.Bounds.Top + vNode.Bounds.Height / 2
-        centerx = centerx - GateWidth / 2
-        centery = centery - GateHeight / 2
-        vNode.Bounds = New RectangleF(centerx, centery, GateWidth, GateHeight)
+        Dim x, y As Single
+        shapeH = Me.unitlength * 10
+        shapeW = shapeH
+        x = vNode.Bounds.Left + vNode.Bounds.Width / 2
+        y = vNode.Bounds.Top + vNode.Bounds.Height / 2
+        x = x - shapeW / 2
+        y = y - shapeH / 2
+        vNode.Bounds = New RectangleF(x, y, shapeW, shapeH)
         vNode.HandlesStyle = HandlesStyle.Invisible
         vNode.Shape = Shapes.Rectangle
         vNode.Transparent = True
-        GateWidth = GateHeight
-        GateHeight = EventHeight / 100 * (10 * Me.unitlength)
-        tNode = Diagram1.Factory.CreateShapeNode(centerx, centery, GateWidth, GateHeight)
+        shapeW = shapeH
+        shapeH = EventHeight / 100 * (10 * Me.unitlength)
+        tNode = Diagram1.Factory.CreateShapeNode(x, y, shapeW, shapeH)
         tNode.Pen = New Pen(pencolor, penWidth)
         tNode.Brush = New SolidBrush(brushcolor)
         tNode.Shape = Shapes.Rectangle
@@ -390,11 +388,11 @@ Partial Public Class FTAControl
 
         tNode.Locked = True
         tNode.IgnoreLayout = True
-        tNode.Text = FTEventTp.Text
+        tNode.Text = vEvent.Text
 
-        GateHeight = Me.GateHeight / 100 * (10 * Me.unitlength)
-        GateWidth = Me.GateWidth / 100 * GateHeight
-        gNode = Diagram1.Factory.CreateShapeNode(centerx + (10 * Me.unitlength - GateWidth) / 2, centery + 10 * Me.unitlength - GateHeight + getBeziter(0.5) * GateHeight, GateWidth, GateHeight)
+        shapeH = Me.GateHeight / 100 * (10 * Me.unitlength)
+        shapeW = Me.GateWidth / 100 * shapeH
+        gNode = Diagram1.Factory.CreateShapeNode(x + (10 * Me.unitlength - shapeW) / 2, y + 10 * Me.unitlength - shapeH + getBezier(0.5) * shapeH, shapeW, shapeH)
         gNode.Shape = getShape("异或门")
         gNode.Pen = New Pen(pencolor, penWidth)
         gNode.Brush = New SolidBrush(brushcolor)

@@ -44,20 +44,20 @@ Partial Public Class FTAControl
             For Each nd As ShapeNode In tmpDia.Nodes
                 ' Nodes without an Id are not event nodes and are never removed here.
                 If nd.Id IsNot Nothing Then
-                    Dim temp As Integer = nd.Id
+                    Dim eventId As Integer = nd.Id
                     If nd.OutgoingLinks.Count = 0 Then
-                        Dim evt1 As FTEvent = FTObject.getEvent(temp)
+                        Dim evt1 As FTEvent = FTObject.getEvent(eventId)
                         If evt1.Gate <> GateType.转移门 Then
-                            If Not Sequence.Contains(temp) Then
-                                Sequence.Add(temp)
+                            If Not Sequence.Contains(eventId) Then
+                                Sequence.Add(eventId)
                             End If
                             tmpDia.Nodes.Remove(nd)
                             Exit For
                         Else
                             '转移门
                             If evt1.TranferText Is Nothing Then
-                                If Not Sequence.Contains(temp) Then
-                                    Sequence.Add(temp)
+                                If Not Sequence.Contains(eventId) Then
+                                    Sequence.Add(eventId)
                                 End If
                                 tmpDia.Nodes.Remove(nd)
                                 Exit For
@@ -65,9 +65,9 @@ Partial Public Class FTAControl
                                 ' A transfer gate with target text counts as ready only once the
                                 ' event looked up from TranferText is already in Sequence. Until
                                 ' then it stays in the copy.
-                                Dim tindex As Integer = FTObject.getEvent(evt1.TranferText).ID
-                                If Sequence.Contains(tindex) Then
-                                    Sequence.Add(temp)
+                                Dim targetId As Integer = FTObject.getEvent(evt1.TranferText).ID
+                                If Sequence.Contains(targetId) Then
+                                    Sequence.Add(eventId)
                                     tmpDia.Nodes.Remove(nd)
                                     Exit For
                                 End If
@@ -142,8 +142,8 @@ Partial Public Class FTAControl
                         Exit Sub
                     End If
 
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.与门)
-                    Dim node As ShapeNode = getAND(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.与门)
+                    Dim node As ShapeNode = getAND(newEvent.ID, newEvent.Text)
                     ' Attaching the child to the parent lets it move with the parent.
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     '获得父节点与刚添加孩子节点之间产生的连接 创建一个链接
@@ -159,8 +159,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.或门)
-                    Dim node As ShapeNode = getOR(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.或门)
+                    Dim node As ShapeNode = getOR(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -173,8 +173,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.非门)
-                    Dim node As ShapeNode = getNot(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.非门)
+                    Dim node As ShapeNode = getNot(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -187,8 +187,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.顺序与门)
-                    Dim node As ShapeNode = getSand(evt2.ID, evt2.Text, evt2.conditionText)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.顺序与门)
+                    Dim node As ShapeNode = getSand(newEvent.ID, newEvent.Text, newEvent.conditionText)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -201,8 +201,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.异或门)
-                    Dim node As ShapeNode = getXOR(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.异或门)
+                    Dim node As ShapeNode = getXOR(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -215,8 +215,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.表决门)
-                    Dim node As ShapeNode = getKN(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.表决门)
+                    Dim node As ShapeNode = getKN(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -229,8 +229,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.禁门)
-                    Dim node As ShapeNode = getForbiddon(evt2.ID, evt2.Text, evt2.conditionText)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.禁门)
+                    Dim node As ShapeNode = getForbiddon(newEvent.ID, newEvent.Text, newEvent.conditionText)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -243,8 +243,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.底事件)
-                    Dim node As ShapeNode = getBottom(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.底事件)
+                    Dim node As ShapeNode = getBottom(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -259,8 +259,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.未指定)
-                    Dim node As ShapeNode = getMiddle(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.未指定)
+                    Dim node As ShapeNode = getMiddle(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -273,8 +273,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.转移门)
-                    Dim node As ShapeNode = getTransfer(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.转移门)
+                    Dim node As ShapeNode = getTransfer(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -287,8 +287,8 @@ Partial Public Class FTAControl
                         MsgBox("无法添加给定类型的事件", MsgBoxStyle.Information, "警告")
                         Exit Sub
                     End If
-                    Dim evt2 As FTEvent = FTObject.addEvent(GateType.未探明事件)
-                    Dim node As ShapeNode = getUnknown(evt2.ID, evt2.Text)
+                    Dim newEvent As FTEvent = FTObject.addEvent(GateType.未探明事件)
+                    Dim node As ShapeNode = getUnknown(newEvent.ID, newEvent.Text)
                     node.AttachTo(Me.currentNode, AttachToNode.TopLeft)
                     link = Diagram1.Factory.CreateDiagramLink(currentNode, node)
                     link.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
@@ -406,20 +406,20 @@ Partial Public Class FTAControl
                 Exit For
             Next
         End While
-        Dim flag As Boolean
+        Dim removed As Boolean
         ' Drops every event whose node is gone, restarting after each removal because the event
         ' list is being changed.
         While (True)
-            flag = False
+            removed = False
             For Each evt As FTEvent In FTObject.Events
                 Dim nd As ShapeNode = Diagram1.FindNodeById(evt.ID)
                 If nd Is Nothing Then
                     FTObject.Events.Remove(evt)
-                    flag = True
+                    removed = True
                     Exit For
                 End If
             Next
-            If Not flag Then Exit While
+            If Not removed Then Exit While
         End While
         RaiseEvent ContentChanged()
     End Sub
@@ -427,20 +427,20 @@ Partial Public Class FTAControl
     ''' Like the cleanup after deleting, but only for basic events whose node no longer exists.
     ''' </summary>
     Friend Sub TrimBottoms()
-        Dim flag As Boolean
+        Dim removed As Boolean
         While (True)
-            flag = False
+            removed = False
             For Each evt As FTEvent In FTObject.Events
                 If evt.Gate = GateType.底事件 Then
                     Dim nd As ShapeNode = Diagram1.FindNodeById(evt.ID)
                     If nd Is Nothing Then
                         FTObject.Events.Remove(evt)
-                        flag = True
+                        removed = True
                         Exit For
                     End If
                 End If
             Next
-            If Not flag Then Exit While
+            If Not removed Then Exit While
         End While
     End Sub
     ''' <summary>
@@ -456,21 +456,21 @@ Partial Public Class FTAControl
     End Sub
     Private Sub Diagram1_NodeDoubleClicked(sender As Object, ByVal e As MindFusion.Diagramming.NodeEventArgs) Handles Diagram1.NodeDoubleClicked
         If e.MouseButton = Windows.Forms.MouseButtons.Left Then
-            Dim PropFrom As New frmEvent
-            Dim parEvent As FTEvent
+            Dim frm As New frmEvent
+            Dim vEvent As FTEvent
             If e.Node.Id IsNot Nothing Then
                 currentNode = e.Node
-                parEvent = FTObject.getEvent(CInt(currentNode.Id))
+                vEvent = FTObject.getEvent(CInt(currentNode.Id))
             Else
                 currentNode = e.Node.MasterGroup.MainItem
-                parEvent = FTObject.getEvent(CInt(currentNode.Id))
+                vEvent = FTObject.getEvent(CInt(currentNode.Id))
             End If
-            PropFrom.mFTA = Me
-            PropFrom.mEvent = parEvent
+            frm.mFTA = Me
+            frm.mEvent = vEvent
             ' The dialog may have changed the gate type, so the node is redrawn to match the
             ' event's current gate.
-            If PropFrom.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Select Case parEvent.Gate
+            If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                Select Case vEvent.Gate
                     Case GateType.与门
                         ToAnd(currentNode)
                     Case GateType.或门

@@ -32,7 +32,7 @@ Partial Public Class FTAControl
 
         'create a rectangle shape as proxy object，role him as the master object
 
-        Dim NodeBG = Diagram1.Factory.CreateShapeNode(x, y, baseheight, basewidth)
+        Dim NodeBG = Diagram1.Factory.CreateShapeNode(x, y, basewidth, baseheight)
         NodeBG.HandlesStyle = HandlesStyle.HatchHandles3
         NodeBG.Shape = Shapes.Rectangle
         NodeBG.Transparent = True
@@ -75,9 +75,9 @@ Partial Public Class FTAControl
 
         Gatenode.AttachTo(NodeBG, CType(6, AttachToNode))
         Gatenode.Locked = True
-        ' MasterGroup() is the group made by the AttachTo calls above. AutoDeleteItems makes
+        ' MasterGroup is the group made by the AttachTo calls above. AutoDeleteItems makes
         ' deleting the master delete its parts too.
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -99,7 +99,7 @@ Partial Public Class FTAControl
 
         'create a rectangle shape as proxy object，role him as the master object
 
-        Dim NodeBG = Diagram1.Factory.CreateShapeNode(0, 0, baseheight, basewidth)
+        Dim NodeBG = Diagram1.Factory.CreateShapeNode(0, 0, basewidth, baseheight)
         NodeBG.HandlesStyle = HandlesStyle.HatchHandles3
         NodeBG.Shape = Shapes.Rectangle
         NodeBG.Transparent = True
@@ -132,7 +132,7 @@ Partial Public Class FTAControl
 
         Gatenode.AttachTo(NodeBG, CType(6, AttachToNode))
         Gatenode.Locked = True
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -154,7 +154,7 @@ Partial Public Class FTAControl
 
         'create a rectangle shape as proxy object，role him as the master object
 
-        Dim NodeBG = Diagram1.Factory.CreateShapeNode(0, 0, baseheight, basewidth)
+        Dim NodeBG = Diagram1.Factory.CreateShapeNode(0, 0, basewidth, baseheight)
         NodeBG.HandlesStyle = HandlesStyle.HatchHandles3
         NodeBG.Shape = Shapes.Rectangle
         NodeBG.Transparent = True
@@ -186,7 +186,7 @@ Partial Public Class FTAControl
 
         Gatenode.AttachTo(NodeBG, CType(6, AttachToNode))
         Gatenode.Locked = True
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -222,7 +222,7 @@ Partial Public Class FTAControl
         ' The event text is read from the model, because the node text is cleared below.
         Dim ev = FTObject.getEvent(vNode.Id)
         '先移除他的拟住之前可能存在的门
-        Dim bDeld As Boolean = False
+        Dim removed As Boolean = False
         Dim nodeTmp As ShapeNode
         ' A node with no subordinate group has no attached parts, so nothing is removed and the
         ' node is simply rebuilt.
@@ -231,16 +231,16 @@ Partial Public Class FTAControl
             ' each pass removes one part, exits and starts over until a pass removes nothing. Only
             ' attached nodes without an Id are removed; attached nodes that have an Id stay.
             Do
-                bDeld = False
+                removed = False
 
                 For Each nodeTmp In vNode.SubordinateGroup.AttachedNodes
                     If nodeTmp.Id Is Nothing Then
                         Diagram1.Nodes.Remove(nodeTmp)
-                        bDeld = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If bDeld = False Then Exit Do
+                If removed = False Then Exit Do
             Loop
         End If
 
@@ -289,7 +289,7 @@ Partial Public Class FTAControl
         Gatenode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
         Gatenode.AttachTo(vNode, CType(6, AttachToNode))
         Gatenode.Locked = True
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -305,20 +305,20 @@ Partial Public Class FTAControl
     Public Function ToOR(ByRef vNode As ShapeNode) As ShapeNode
         Dim ev = FTObject.getEvent(vNode.Id)
         '先移除他的拟住之前可能存在的门
-        Dim bDeld As Boolean = False
+        Dim removed As Boolean = False
         Dim nodeTmp As ShapeNode
         If vNode.SubordinateGroup IsNot Nothing Then
 
             Do
-                bDeld = False
+                removed = False
                 For Each nodeTmp In vNode.SubordinateGroup.AttachedNodes
                     If nodeTmp.Id Is Nothing Then
                         Diagram1.Nodes.Remove(nodeTmp)
-                        bDeld = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If bDeld = False Then Exit Do
+                If removed = False Then Exit Do
             Loop
 
         End If
@@ -359,16 +359,16 @@ Partial Public Class FTAControl
 
         baseheight = GateHeight / 100 * basewidth
         basewidth = GateWidth / 100 * baseheight
-        ' Unlike the other gates, the OR gate is shifted down by getBeziter(0.5F) times its own
+        ' Unlike the other gates, the OR gate is shifted down by getBezier(0.5F) times its own
         ' height.
-        Gatenode = Diagram1.Factory.CreateShapeNode(x + (10 * unitlength - basewidth) / 2, y + 10 * unitlength - baseheight + getBeziter(0.5F) * baseheight, basewidth, baseheight)
+        Gatenode = Diagram1.Factory.CreateShapeNode(x + (10 * unitlength - basewidth) / 2, y + 10 * unitlength - baseheight + getBezier(0.5F) * baseheight, basewidth, baseheight)
         Gatenode.Shape = getShape("或门")
         Gatenode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         Gatenode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
 
         Gatenode.AttachTo(vNode, CType(6, AttachToNode))
         Gatenode.Locked = True
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -385,20 +385,20 @@ Partial Public Class FTAControl
     Public Function ToNot(ByVal vNode As ShapeNode) As ShapeNode
         Dim ev = FTObject.getEvent(vNode.Id)
         '先移除他的拟住之前可能存在的门
-        Dim bDeld As Boolean = False
+        Dim removed As Boolean = False
         Dim nodeTmp As ShapeNode
         If vNode.SubordinateGroup IsNot Nothing Then
             Do
-                bDeld = False
+                removed = False
 
                 For Each nodeTmp In vNode.SubordinateGroup.AttachedNodes
                     If nodeTmp.Id Is Nothing Then
                         Diagram1.Nodes.Remove(nodeTmp)
-                        bDeld = True
+                        removed = True
                         Exit For
                     End If
                 Next
-                If bDeld = False Then Exit Do
+                If removed = False Then Exit Do
             Loop
 
 
@@ -446,7 +446,7 @@ Partial Public Class FTAControl
         Gatenode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
         Gatenode.AttachTo(vNode, CType(6, AttachToNode))
         Gatenode.Locked = True
-        Gatenode.MasterGroup().AutoDeleteItems = True
+        Gatenode.MasterGroup.AutoDeleteItems = True
         Gatenode.IgnoreLayout = True
         Dim link = Diagram1.Factory.CreateDiagramLink(FTElementNode, Gatenode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)

@@ -24,12 +24,12 @@ Partial Public Class FTAControl
         For Each link As DiagramLink In vNode.OutgoingLinks
             If Not (childNodes.Contains(link.Destination)) Then
                 childNodes.Add(link.Destination)
-                Dim FT = FTObject.getEvent(CInt(link.Destination.Id))
+                Dim vEvent = FTObject.getEvent(CInt(link.Destination.Id))
                 ' A transfer gate with a TranferText continues from the node of the event that
                 ' text resolves to. That node itself is not added, only the nodes its links reach.
-                If FT.Gate = GateType.转移门 AndAlso FT.TranferText.Length <> 0 Then
-                    FT = FTObject.getEvent(FT.TranferText)
-                    Dim vn As ShapeNode = Diagram1.FindNodeById(FT.ID)
+                If vEvent.Gate = GateType.转移门 AndAlso vEvent.TranferText.Length <> 0 Then
+                    vEvent = FTObject.getEvent(vEvent.TranferText)
+                    Dim vn As ShapeNode = Diagram1.FindNodeById(vEvent.ID)
                     getChildNodes(vn)
                 End If
                 getChildNodes(link.Destination)
@@ -48,11 +48,11 @@ Partial Public Class FTAControl
     ''' </summary>
     Public Function IsIndependentTree(ByVal vNode As ShapeNode) As Boolean
         childNodes = New List(Of ShapeNode)()
-        Dim FT = FTObject.getEvent(CInt(vNode.Id))
-        If FT.Gate = GateType.底事件 Or FT.Gate = GateType.未探明事件 Then
+        Dim vEvent = FTObject.getEvent(CInt(vNode.Id))
+        If vEvent.Gate = GateType.底事件 Or vEvent.Gate = GateType.未探明事件 Then
             childNodes.Clear()
             Return True
-        ElseIf FT.Gate = GateType.转移门 Then
+        ElseIf vEvent.Gate = GateType.转移门 Then
             childNodes.Clear()
             Return False
         End If
@@ -192,12 +192,12 @@ Partial Public Class FTAControl
         Dim MinX As Single = 0
 
         Dim MinNode As ShapeNode = Nothing
-        Dim MaxWidth As Single = 0
-        Dim MaxNodeWidth As ShapeNode = Nothing
+        Dim MaxX As Single = 0
+        Dim MaxXNode As ShapeNode = Nothing
 
         Dim MaxY As Single = 0
 
-        Dim MaxNodeHeight As ShapeNode = Nothing
+        Dim MaxYNode As ShapeNode = Nothing
         For Each vNode As ShapeNode In Diagram1.Nodes
             If Not vNode.Id Is Nothing Then
                 ' MinX starts at 0, so only nodes reaching left of 0 trigger a resize. Nodes
@@ -206,14 +206,13 @@ Partial Public Class FTAControl
                     MinX = vNode.Bounds.Left
                     MinNode = vNode
                 End If
-                ' MaxWidth holds the right edge, not a width.
-                If vNode.Bounds.Left + vNode.Bounds.Width > MaxWidth Then
-                    MaxWidth = vNode.Bounds.Left + vNode.Bounds.Width
-                    MaxNodeWidth = vNode
+                If vNode.Bounds.Left + vNode.Bounds.Width > MaxX Then
+                    MaxX = vNode.Bounds.Left + vNode.Bounds.Width
+                    MaxXNode = vNode
                 End If
                 If vNode.Bounds.Top + vNode.Bounds.Height > MaxY Then
                     MaxY = vNode.Bounds.Top + vNode.Bounds.Height
-                    MaxNodeHeight = vNode
+                    MaxYNode = vNode
                 End If
 
             End If
@@ -223,11 +222,11 @@ Partial Public Class FTAControl
         If MinX < 0 AndAlso Not MinNode Is Nothing Then
             Diagram1.ResizeToFitItem(MinNode)
         End If
-        If MaxWidth > Diagram1.Bounds.Left + Diagram1.Bounds.Width AndAlso Not MaxNodeWidth Is Nothing Then
-            Diagram1.ResizeToFitItem(MaxNodeWidth)
+        If MaxX > Diagram1.Bounds.Left + Diagram1.Bounds.Width AndAlso Not MaxXNode Is Nothing Then
+            Diagram1.ResizeToFitItem(MaxXNode)
         End If
-        If MaxY > Diagram1.Bounds.Top + Diagram1.Bounds.Height AndAlso Not MaxNodeHeight Is Nothing Then
-            Diagram1.ResizeToFitItem(MaxNodeHeight)
+        If MaxY > Diagram1.Bounds.Top + Diagram1.Bounds.Height AndAlso Not MaxYNode Is Nothing Then
+            Diagram1.ResizeToFitItem(MaxYNode)
         End If
     End Sub
 
@@ -235,7 +234,7 @@ Partial Public Class FTAControl
     ''' Cubic Bezier with control values 0, 10, 10, 0, scaled by 1/100. At t = 0.5 both middle terms
     ''' are 3.75, giving 0.075, its largest value.
     ''' </summary>
-    Private Function getBeziter(ByVal t As Single) As Single
+    Private Function getBezier(ByVal t As Single) As Single
         Dim term1, term2, term3, term4 As Single
         Dim x1 As Single = 0
         Dim x2 As Single = 10

@@ -45,9 +45,9 @@ Partial Public Class FTAControl
     ''' <remarks></remarks>
     Public Function RefreshUnknown(vNode As MindFusion.Diagramming.ShapeNode) As MindFusion.Diagramming.ShapeNode
 
-        Dim vEevent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
         '如果存在已定义的事件，处理方式如下，否则新建一个未定义事件
-        Dim ok As Boolean = False
+        Dim removed As Boolean = False
         '判断创建节点是否为空，如果不为空，则删除之
         If Not vNode.SubordinateGroup Is Nothing Then
 
@@ -57,7 +57,7 @@ Partial Public Class FTAControl
             ' kept.
             Do
 
-                ok = False
+                removed = False
 
                 For Each subNode As MindFusion.Diagramming.ShapeNode In vNode.SubordinateGroup.AttachedNodes
 
@@ -65,12 +65,12 @@ Partial Public Class FTAControl
 
                         Diagram1.Nodes.Remove(subNode)
 
-                        ok = True
+                        removed = True
                         Exit For
                     End If
                 Next
 
-            Loop While ok
+            Loop While removed
 
         End If
 
@@ -85,14 +85,14 @@ Partial Public Class FTAControl
 
         x = x - nodeSize / 2
         y = y - nodeSize / 2
-        vNode.Text = vEevent.Text
+        vNode.Text = vEvent.Text
 
         vNode.Bounds = New RectangleF(x, y, nodeSize, nodeSize)
 
         vNode.Transparent = False
         vNode.HandlesStyle = CType(7, MindFusion.Diagramming.HandlesStyle)
         vNode.Shape = MindFusion.Diagramming.Shapes.Decision
-        vNode.Pen() = New MindFusion.Drawing.Pen(Pencolor, Me.PenWidth)
+        vNode.Pen = New MindFusion.Drawing.Pen(pencolor, Me.penWidth)
 
         vNode.Brush = New MindFusion.Drawing.SolidBrush(Me.brushcolor)
 
@@ -112,17 +112,17 @@ Partial Public Class FTAControl
 
         If Not Me.currentNode Is Nothing Then
 
-            Dim vEevent As FTEvent = FTObject.getEvent(Me.currentNode.Id)
+            Dim vEvent As FTEvent = FTObject.getEvent(Me.currentNode.Id)
             Dim frm As New frmEvent
             frm.mFTA = Me
-            frm.mEvent = vEevent
+            frm.mEvent = vEvent
 
 
             ' The node is redrawn only when the dialog returns OK. The gate is read after the
             ' dialog, so a gate type chosen in it decides the new shape.
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Select Case vEevent.Gate
+                Select Case vEvent.Gate
 
                     Case GateType.与门
                         ToAnd(currentNode)
@@ -180,7 +180,7 @@ Partial Public Class FTAControl
         ' Links run from parent to child. Valid counts a gate's OutgoingLinks as its inputs, so
         ' the direction matters.
         Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(currentNode, vNode)
-        vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+        vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
         Diagram1.Selection.Change(vNode)
         ' Sends the link behind the nodes so it does not draw over them.
         vLink.ZBottom(False)
@@ -297,7 +297,7 @@ Partial Public Class FTAControl
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
 
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -312,7 +312,7 @@ Partial Public Class FTAControl
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
 
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -325,7 +325,7 @@ Partial Public Class FTAControl
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
 
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -337,7 +337,7 @@ Partial Public Class FTAControl
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
 
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -348,7 +348,7 @@ Partial Public Class FTAControl
                 vNode = getXOR(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -359,7 +359,7 @@ Partial Public Class FTAControl
                 vNode = getKN(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -370,7 +370,7 @@ Partial Public Class FTAControl
                 vNode = getForbiddon(newEvent.ID, newEvent.Text, newEvent.conditionText)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -381,7 +381,7 @@ Partial Public Class FTAControl
                 vNode = getBottom(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -392,7 +392,7 @@ Partial Public Class FTAControl
                 vNode = getMiddle(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -403,7 +403,7 @@ Partial Public Class FTAControl
                 vNode = getTransfer(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()
@@ -415,7 +415,7 @@ Partial Public Class FTAControl
                 vNode = getUnknown(newEvent.ID, newEvent.Text)
                 vNode.AttachTo(ParentNode, MindFusion.Diagramming.AttachToNode.TopLeft)
                 Dim vLink As MindFusion.Diagramming.DiagramLink = Diagram1.Factory.CreateDiagramLink(ParentNode, vNode)
-                vLink.Pen() = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
+                vLink.Pen = New MindFusion.Drawing.Pen(Me.pencolor, Me.penWidth)
                 Diagram1.Selection.Change(vNode)
                 vLink.ZBottom(False)
                 Me.Rearrange()

@@ -13,8 +13,8 @@ Partial Public Class FTAControl
         ' Redraws a voting gate node. vNode becomes a transparent square of 10 * unitlength that
         ' holds the event box, a gate labelled r/N at its bottom edge, and a link between them.
         ' vNode.Id must name an event in FTObject, because that event's Text fills the box.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD, shapeW As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
@@ -23,15 +23,15 @@ Partial Public Class FTAControl
             ' pass deletes at most one part whose Id is Nothing and then rescans. The loop ends
             ' when a full pass finds none, and parts that have an Id stay attached.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -64,7 +64,7 @@ Partial Public Class FTAControl
         rect1.AttachTo(vNode, CType(6, AttachToNode))
         rect1.Locked = True 'Locked=true表示addOwnerNode的节点不受拖拽操作
         rect1.IgnoreLayout = True 'IgnoreLayout = true 表示addNode后圆矩形的位置不需要调整，包括如果在最上面也不要被调整到最下面，因为自动更新时调整
-        rect1.Text = FT1.Text
+        rect1.Text = vEvent.Text
 
         '3、生成上面的表决门
         shapeH = GateHeight / 100 * shapeD
@@ -106,23 +106,23 @@ Partial Public Class FTAControl
     Public Function RefreshSAnd(ByVal vNode As ShapeNode) As ShapeNode
         ' Same layout as RefreshKN, but with an AND gate without text and a condition box to the
         ' right of the square, linked to the gate.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD, shapeW As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
         If Not vNode.SubordinateGroup Is Nothing Then
             ' Same one-removal-per-pass cleanup as in RefreshKN.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -151,7 +151,7 @@ Partial Public Class FTAControl
         rect1.AttachTo(vNode, CType(6, AttachToNode))
         rect1.Locked = True 'Locked=true表示addOwnerNode的节点不受拖拽操作
         rect1.IgnoreLayout = True 'IgnoreLayout = true 表示addNode后圆矩形的位置不需要调整，包括如果在最上面也不要被调整到最下面，因为自动更新时调整
-        rect1.Text = FT1.Text
+        rect1.Text = vEvent.Text
 
         '3、生成上面的与门
         shapeH = GateHeight / 100 * shapeD
@@ -175,7 +175,7 @@ Partial Public Class FTAControl
         condition.Locked = True
         condition.MasterGroup.AutoDeleteItems = True
         condition.IgnoreLayout = True
-        condition.Text = FT1.conditionText
+        condition.Text = vEvent.conditionText
 
         Dim link1 As DiagramLink = Diagram1.Factory.CreateDiagramLink(rect1, gate)
         link1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -200,23 +200,23 @@ Partial Public Class FTAControl
     Public Function RefreshForbiddon(ByVal vNode As ShapeNode) As ShapeNode
         ' Inhibit gate node. Laid out like RefreshSAnd, but the gate is a Decision2 shape turned
         ' 270 degrees.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD, shapeW As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
         If Not vNode.SubordinateGroup Is Nothing Then
             ' Same one-removal-per-pass cleanup as in RefreshKN.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -247,7 +247,7 @@ Partial Public Class FTAControl
         ' place.
         rect1.Locked = True
         rect1.IgnoreLayout = True
-        rect1.Text = FT1.Text
+        rect1.Text = vEvent.Text
 
         '3、生成上面的禁门
         shapeH = GateHeight / 100 * shapeD
@@ -276,7 +276,7 @@ Partial Public Class FTAControl
         condition.Locked = True
         condition.MasterGroup.AutoDeleteItems = True
         condition.IgnoreLayout = True
-        condition.Text = FT1.conditionText
+        condition.Text = vEvent.conditionText
 
         Dim link1 As DiagramLink = Diagram1.Factory.CreateDiagramLink(rect1, gate)
         link1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
@@ -303,8 +303,8 @@ Partial Public Class FTAControl
 
         ' For a basic event no parts are created. vNode itself becomes the filled circle carrying
         ' the event text, so it is made opaque and ZTop is not called.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
@@ -312,15 +312,15 @@ Partial Public Class FTAControl
             ' Same cleanup as the gate types, so stale attached parts are still removed even
             ' though none are recreated here.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -333,7 +333,7 @@ Partial Public Class FTAControl
         ' unitlength 5 gives a diameter of 25, centred on the old centre.
         Dim x As Single = vNode.Bounds.Left + vNode.Bounds.Width / 2 - shapeD / 2
         Dim y As Single = vNode.Bounds.Top + vNode.Bounds.Height / 2 - shapeD / 2
-        vNode.Text = FT1.Text
+        vNode.Text = vEvent.Text
         vNode.Bounds = New System.Drawing.RectangleF(x, y, shapeD, shapeD)
         ' Unlike the other node types, vNode is the visible shape here, so it gets its own pen and
         ' fill.
@@ -355,23 +355,23 @@ Partial Public Class FTAControl
     Public Function RefreshMiddle(ByVal vNode As ShapeNode) As ShapeNode
         ' Intermediate event node. Same layout as RefreshKN, with a plain rectangle in the gate
         ' slot and no text on it.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD, shapeW As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
         If Not vNode.SubordinateGroup Is Nothing Then
             ' Same one-removal-per-pass cleanup as in RefreshKN.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -400,7 +400,7 @@ Partial Public Class FTAControl
         rect1.AttachTo(vNode, CType(6, AttachToNode))
         rect1.Locked = True
         rect1.IgnoreLayout = True
-        rect1.Text = FT1.Text
+        rect1.Text = vEvent.Text
 
         '3、生成下面的矩形
         shapeH = GateHeight / 100 * shapeD
@@ -430,23 +430,23 @@ Partial Public Class FTAControl
     ''' <remarks></remarks>
     Public Function RefreshTransfer(ByRef vNode As ShapeNode) As ShapeNode
         ' Transfer node. Same layout as RefreshKN, with an Alternative shape in the gate slot.
-        Dim FT1 As FTEvent = FTObject.getEvent(vNode.Id)
-        Dim rotated As Boolean = False
+        Dim vEvent As FTEvent = FTObject.getEvent(vNode.Id)
+        Dim removed As Boolean = False
         Dim shapeD, shapeW As Single '一个事件矩形的长宽
 
         '先删掉原来的子图形（上面的与门和主体事件矩形）
         If Not vNode.SubordinateGroup Is Nothing Then
             ' Same one-removal-per-pass cleanup as in RefreshKN.
             Do
-                rotated = False
+                removed = False
                 For Each shape As ShapeNode In vNode.SubordinateGroup.AttachedNodes
                     If shape.Id Is Nothing Then 'Id为nothing表示已经删除掉，但vNode.SubordinateGroup.AttachedNodes中没有更新列表
                         Diagram1.Nodes.Remove(shape) '删掉shapeNode,有SubordinateGraph,一次执行一个，所以循环
-                        rotated = True '只要执行一次Remove,AttachedNodes都是要更新的
+                        removed = True '只要执行一次Remove,AttachedNodes都是要更新的
                         Exit For
                     End If
                 Next
-                If Not rotated Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
+                If Not removed Then '已经遍历完自图形中所有的图寻找未删除掉的子节点
                     Exit Do 'AttachedNodes中所有的节点都已经是删除状态
                 End If
             Loop
@@ -475,7 +475,7 @@ Partial Public Class FTAControl
         rect1.AttachTo(vNode, CType(6, AttachToNode))
         rect1.Locked = True 'Locked=true表示addOwnerNode的节点不受拖拽操作
         rect1.IgnoreLayout = True 'IgnoreLayout = true 表示addNode后圆矩形的位置不需要调整，包括如果在最上面也不要被调整到最下面，因为自动更新时调整
-        rect1.Text = FT1.Text
+        rect1.Text = vEvent.Text
 
         '3、生成上面的转入
         shapeH = GateHeight / 100 * shapeD

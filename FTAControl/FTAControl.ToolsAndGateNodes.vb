@@ -11,32 +11,30 @@ Partial Public Class FTAControl
     ''' tree are read.
     ''' </summary>
     Public Sub Load(ByVal element As XElement)
-        Dim node As XElement = element
-        Diagram1.LoadFromString(node.Element("Graph").Value)
-        unitlength = CSng(node.Element("UnitLength").Value)
-        EventHeight = CInt(node.Element("EventHeight").Value)
-        GateHeight = CInt(node.Element("GateHeight").Value)
-        GateWidth = CInt(node.Element("GateWidth").Value)
-        BottomWidth = CInt(node.Element("BottomWidth").Value)
+        Diagram1.LoadFromString(element.Element("Graph").Value)
+        unitlength = CSng(element.Element("UnitLength").Value)
+        EventHeight = CInt(element.Element("EventHeight").Value)
+        GateHeight = CInt(element.Element("GateHeight").Value)
+        GateWidth = CInt(element.Element("GateWidth").Value)
+        BottomWidth = CInt(element.Element("BottomWidth").Value)
         'pen
-        pencolor = Color.FromArgb(CInt(node.Element("PenColor").Value))
+        pencolor = Color.FromArgb(CInt(element.Element("PenColor").Value))
         ' CSng parses the text with the current culture, so the decimal separator must match the
         ' one used when the value was written.
-        penWidth = CSng(node.Element("PenWidth").Value)
+        penWidth = CSng(element.Element("PenWidth").Value)
         'brush
-        brushcolor = Color.FromArgb(CInt(node.Element("BrushColor").Value))
-        textcolor = Color.FromArgb(CInt(node.Element("TextColor").Value))
-        xspace = CInt(node.Element("XSpace").Value)
-        yspace = CInt(node.Element("YSpace").Value)
+        brushcolor = Color.FromArgb(CInt(element.Element("BrushColor").Value))
+        textcolor = Color.FromArgb(CInt(element.Element("TextColor").Value))
+        xspace = CInt(element.Element("XSpace").Value)
+        yspace = CInt(element.Element("YSpace").Value)
         'grid
-        If node.Element("ShowGrid") IsNot Nothing Then IsShowGrid = CBool(node.Element("ShowGrid").Value)
-        If node.Element("AlignGrid") IsNot Nothing Then IsAlignGrid = CBool(node.Element("AlignGrid").Value)
-        If node.Element("GridX") IsNot Nothing Then GridX = CInt(node.Element("GridX").Value)
-        If node.Element("GridY") IsNot Nothing Then GridY = CInt(node.Element("GridY").Value)
-        If node.Element("Font") IsNot Nothing Then LoadFont(node.Element("Font"))
+        If element.Element("ShowGrid") IsNot Nothing Then IsShowGrid = CBool(element.Element("ShowGrid").Value)
+        If element.Element("AlignGrid") IsNot Nothing Then IsAlignGrid = CBool(element.Element("AlignGrid").Value)
+        If element.Element("GridX") IsNot Nothing Then GridX = CInt(element.Element("GridX").Value)
+        If element.Element("GridY") IsNot Nothing Then GridY = CInt(element.Element("GridY").Value)
+        If element.Element("Font") IsNot Nothing Then LoadFont(element.Element("Font"))
         ' FTObject must already exist; this fills it and does not create it.
-        FTObject.Load(node.Element("FT"))
-        node = Nothing
+        FTObject.Load(element.Element("FT"))
         ' xspace is used as the margin left around the items when the diagram is resized.
         Diagram1.ResizeToFitItems(xspace)
         RefreshGraph()
@@ -128,7 +126,7 @@ Partial Public Class FTAControl
         End If
     End Sub
     Public Sub SavePicture(ByVal vFileName As String, ByVal vformat As System.Drawing.Imaging.ImageFormat)
-        Dim img As System.Drawing.Image = CType(Me.Diagram1.CreateImage(), Image)
+        Dim img As System.Drawing.Image = Me.Diagram1.CreateImage()
         ' The image format comes from vformat, not from the file name's extension.
         Try
             img.Save(vFileName, vformat)
@@ -148,33 +146,33 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
+        Dim eventNode As ShapeNode
         ' EventHeight and GateHeight are percentages of l, while GateWidth is a percentage of
         ' gateh.
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
-        node2.Shape = getShape("与门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
+        gateNode.Shape = getShape("与门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
         ' MasterGroup exists only once the node is attached, so this must come after AttachTo;
         ' deleting the root then also deletes the parts attached to it.
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
         ' The link runs from the name box to the gate.
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -191,30 +189,30 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，支持弧线
         ' Unlike the AND gate, this one is shifted down by a fraction of gateh taken from
-        ' getBeziter(0.5F).
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh + getBeziter(0.5F) * gateh, gatew, gateh)
-        node2.Shape = getShape("或门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        ' getBezier(0.5F).
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh + getBezier(0.5F) * gateh, gatew, gateh)
+        gateNode.Shape = getShape("或门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -230,28 +228,28 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
-        node2.Shape = getShape("非门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
+        gateNode.Shape = getShape("非门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -268,30 +266,30 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
         ' Placed like the OR gate and marked with the text XOR.
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh + getBeziter(0.5F) * gateh, gatew, gateh)
-        node2.Shape = getShape("异或门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.Text = "XOR"
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh + getBezier(0.5F) * gateh, gatew, gateh)
+        gateNode.Shape = getShape("异或门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.Text = "XOR"
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -308,30 +306,30 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
-        node2.Shape = getShape("表决门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
+        gateNode.Shape = getShape("表决门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
         ' The r/N text marks this as a voting gate.
-        node2.Text = "r/N"
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        gateNode.Text = "r/N"
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -348,47 +346,47 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
-        node2 = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gatew) / 2, l - gateh, gatew, gateh)
         ' This uses the same shape as the AND gate; only the condition box makes it different.
-        node2.Shape = getShape("与门")
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
+        gateNode.Shape = getShape("与门")
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
 
-        Dim node3 As ShapeNode
+        Dim conditionNode As ShapeNode
         ' The condition box starts at x = l, right of the root's bounds, and has the same size as
         ' the gate.
-        node3 = Diagram1.Factory.CreateShapeNode(l, l - gateh, gatew, gateh)
-        node3.Shape = Shapes.Rectangle
-        node3.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node3.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node3.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node3.Locked = True
-        node3.MasterGroup.AutoDeleteItems = True
-        node3.IgnoreLayout = True
-        node3.Text = conname
+        conditionNode = Diagram1.Factory.CreateShapeNode(l, l - gateh, gatew, gateh)
+        conditionNode.Shape = Shapes.Rectangle
+        conditionNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        conditionNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        conditionNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        conditionNode.Locked = True
+        conditionNode.MasterGroup.AutoDeleteItems = True
+        conditionNode.IgnoreLayout = True
+        conditionNode.Text = conname
 
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
-        link = Diagram1.Factory.CreateDiagramLink(node2, node3)
+        link = Diagram1.Factory.CreateDiagramLink(gateNode, conditionNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
@@ -405,49 +403,49 @@ Partial Public Class FTAControl
         nRoot.Shape = Shapes.Rectangle
         nRoot.Transparent = True
         nRoot.Id = id
-        Dim node1 As ShapeNode
-        node1 = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
-        node1.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node1.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node1.Shape = Shapes.Rectangle
-        node1.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node1.Locked = True
-        node1.IgnoreLayout = True
-        node1.Text = name
+        Dim eventNode As ShapeNode
+        eventNode = Diagram1.Factory.CreateShapeNode(0, 0, l, CSng(EventHeight / 100 * l))
+        eventNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        eventNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        eventNode.Shape = Shapes.Rectangle
+        eventNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        eventNode.Locked = True
+        eventNode.IgnoreLayout = True
+        eventNode.Text = name
 
-        Dim node2 As ShapeNode
+        Dim gateNode As ShapeNode
         Dim gateh As Single = CSng(GateHeight / 100 * l)
         Dim gatew As Single = CSng(GateWidth / 100 * gateh)    '底部宽，矩形
         ' Width and height are passed swapped, and the 270 degree turn swaps them back, so the
         ' shape looks gatew wide and gateh high. Its centre is at x = l/2, y = l - gateh/2, so
         ' after the turn its bottom edge lies on l.
-        node2 = Diagram1.Factory.CreateShapeNode((l - gateh) / 2, l - (gateh + gatew) / 2, gateh, gatew)
-        node2.Shape = Shapes.Decision2
-        node2.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node2.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node2.RotationAngle = 270
-        node2.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node2.Locked = True
-        node2.MasterGroup.AutoDeleteItems = True
-        node2.IgnoreLayout = True
+        gateNode = Diagram1.Factory.CreateShapeNode((l - gateh) / 2, l - (gateh + gatew) / 2, gateh, gatew)
+        gateNode.Shape = Shapes.Decision2
+        gateNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        gateNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        gateNode.RotationAngle = 270
+        gateNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        gateNode.Locked = True
+        gateNode.MasterGroup.AutoDeleteItems = True
+        gateNode.IgnoreLayout = True
 
-        Dim node3 As ShapeNode
+        Dim conditionNode As ShapeNode
         ' The condition box sits right of the root's bounds at x = l.
-        node3 = Diagram1.Factory.CreateShapeNode(l, l - gateh, gatew, gateh)
-        node3.Shape = Shapes.Rectangle
-        node3.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
-        node3.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
-        node3.AttachTo(nRoot, AttachToNode.BottomCenter)
-        node3.Locked = True
-        node3.MasterGroup.AutoDeleteItems = True
-        node3.IgnoreLayout = True
-        node3.Text = conname
+        conditionNode = Diagram1.Factory.CreateShapeNode(l, l - gateh, gatew, gateh)
+        conditionNode.Shape = Shapes.Rectangle
+        conditionNode.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
+        conditionNode.Brush = New MindFusion.Drawing.SolidBrush(brushcolor)
+        conditionNode.AttachTo(nRoot, AttachToNode.BottomCenter)
+        conditionNode.Locked = True
+        conditionNode.MasterGroup.AutoDeleteItems = True
+        conditionNode.IgnoreLayout = True
+        conditionNode.Text = conname
 
-        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(node1, node2)
+        Dim link As DiagramLink = Diagram1.Factory.CreateDiagramLink(eventNode, gateNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True
-        link = Diagram1.Factory.CreateDiagramLink(node2, node3)
+        link = Diagram1.Factory.CreateDiagramLink(gateNode, conditionNode)
         link.Pen = New MindFusion.Drawing.Pen(pencolor, penWidth)
         link.Locked = True
         link.IgnoreLayout = True

@@ -164,32 +164,32 @@ Partial Public Class FTAControl
         ' An empty namespace gives unqualified element names such as <GridX>.
         Dim xns As XNamespace = XNamespace.Get("")
         Dim rootname As XName = xns.GetName("FTAControl")
-        Dim graph As XName = xns.GetName("Graph")
-        Dim uintlength As XName = xns.GetName("UnitLength")
+        Dim graphName As XName = xns.GetName("Graph")
+        Dim unitlengthName As XName = xns.GetName("UnitLength")
         Dim eventheightName As XName = xns.GetName("EventHeight")
         Dim gateheightName As XName = xns.GetName("GateHeight")
         Dim gatewidthName As XName = xns.GetName("GateWidth")
         Dim bottomwidthName As XName = xns.GetName("BottomWidth")
-        Dim pencol As XName = xns.GetName("PenColor")
-        Dim penwid As XName = xns.GetName("PenWidth")
-        Dim brushcol As XName = xns.GetName("BrushColor")
-        Dim textcol As XName = xns.GetName("TextColor")
-        Dim xspacecol As XName = xns.GetName("XSpace")
-        Dim yspacecol As XName = xns.GetName("YSpace")
-        Dim showgrid_ As XName = xns.GetName("ShowGrid")
-        Dim aligngrid_ As XName = xns.GetName("AlignGrid")
-        Dim gridx_ As XName = xns.GetName("GridX")
-        Dim gridy_ As XName = xns.GetName("GridY")
+        Dim pencolorName As XName = xns.GetName("PenColor")
+        Dim penwidthName As XName = xns.GetName("PenWidth")
+        Dim brushcolorName As XName = xns.GetName("BrushColor")
+        Dim textcolorName As XName = xns.GetName("TextColor")
+        Dim xspaceName As XName = xns.GetName("XSpace")
+        Dim yspaceName As XName = xns.GetName("YSpace")
+        Dim showgridName As XName = xns.GetName("ShowGrid")
+        Dim aligngridName As XName = xns.GetName("AlignGrid")
+        Dim gridxName As XName = xns.GetName("GridX")
+        Dim gridyName As XName = xns.GetName("GridY")
         Dim element As XElement = Nothing
 
         Dim xelement As XElement
 
         element = New XElement(rootname)
-        xelement = New XElement(graph)
+        xelement = New XElement(graphName)
         xelement.Add(cdata)
         element.Add(xelement)
 
-        xelement = New XElement(uintlength)
+        xelement = New XElement(unitlengthName)
         xelement.Add(Me.unitlength)
         element.Add(xelement)
 
@@ -210,45 +210,45 @@ Partial Public Class FTAControl
         xelement.Add(BottomWidth)
         element.Add(xelement)
 
-        xelement = New XElement(pencol)
+        xelement = New XElement(pencolorName)
         ' Colors are written as signed ARGB integers; opaque white becomes -1.
         xelement.Add(pencolor.ToArgb)
         element.Add(xelement)
 
-        xelement = New XElement(penwid)
+        xelement = New XElement(penwidthName)
         xelement.Add(penWidth)
         element.Add(xelement)
 
 
-        xelement = New XElement(brushcol)
+        xelement = New XElement(brushcolorName)
         xelement.Add(brushcolor.ToArgb)
         element.Add(xelement)
 
-        xelement = New XElement(textcol)
+        xelement = New XElement(textcolorName)
         xelement.Add(textcolor.ToArgb)
         element.Add(xelement)
 
-        xelement = New XElement(xspacecol)
+        xelement = New XElement(xspaceName)
         xelement.Add(xspace)
         element.Add(xelement)
 
-        xelement = New XElement(yspacecol)
+        xelement = New XElement(yspaceName)
         xelement.Add(yspace)
         element.Add(xelement)
 
-        xelement = New XElement(showgrid_)
+        xelement = New XElement(showgridName)
         xelement.Add(Me.IsShowGrid)
         element.Add(xelement)
 
-        xelement = New XElement(aligngrid_)
+        xelement = New XElement(aligngridName)
         xelement.Add(Me.IsAlignGrid)
         element.Add(xelement)
 
-        xelement = New XElement(gridx_)
+        xelement = New XElement(gridxName)
         xelement.Add(Me.GridX)
         element.Add(xelement)
 
-        xelement = New XElement(gridy_)
+        xelement = New XElement(gridyName)
         xelement.Add(Me.GridY)
         element.Add(xelement)
 
@@ -263,19 +263,19 @@ Partial Public Class FTAControl
 
     Private Function SaveFont() As XElement
         Dim rName As XName = Nothing
-        Dim nNodename As XName = Nothing
+        Dim nFamilyname As XName = Nothing
         Dim nsizename As XName = Nothing
         Dim nUnitname As XName = Nothing
         Dim nStylename As XName = Nothing
         Dim xns As XNamespace = XNamespace.Get("")
         rName = xns.GetName("Font")
-        nNodename = xns.GetName("Name")
+        nFamilyname = xns.GetName("Name")
         nsizename = xns.GetName("Size")
         nUnitname = xns.GetName("Unit")
         nStylename = xns.GetName("Style")
         Dim element As New XElement(rName)
         Dim xelement As XElement
-        xelement = New XElement(nNodename)
+        xelement = New XElement(nFamilyname)
         ' Only the family name is kept. LoadFont rebuilds the font from name, size, style and
         ' unit.
         xelement.Add(mfont.FontFamily.Name)     '只存储Fontfamily
@@ -298,14 +298,14 @@ Partial Public Class FTAControl
         ' A missing Name, Size, Style or Unit child makes Element return Nothing, and reading its
         ' Value then throws, so the Font element must hold all four.
         Dim fontSize As Single = element.Element("Size").Value
-        Dim fontStays As System.Drawing.FontStyle
+        Dim fontStyle As System.Drawing.FontStyle
         Dim fontUnit As GraphicsUnit
         ' If parsing fails, the variable keeps its zero value (FontStyle.Regular,
         ' GraphicsUnit.World). A combined style saved by ToString, such as "Bold, Italic", parses
         ' back.
-        System.Enum.TryParse(element.Element("Style").Value, fontStays)
+        System.Enum.TryParse(element.Element("Style").Value, fontStyle)
         System.Enum.TryParse(element.Element("Unit").Value, fontUnit)
-        Dim newfont As New System.Drawing.Font(fontFamily, fontSize, fontStays, fontUnit)
+        Dim newfont As New System.Drawing.Font(fontFamily, fontSize, fontStyle, fontUnit)
         '加载字体
 
         Me.Font = newfont
