@@ -34,14 +34,14 @@ Public Class BoolSet
         Dim i As Integer = 0
         Do
             Dim CuttoAbsorb As List(Of Integer) = Me(i)
-            Dim Exflag As Boolean = False
+            Dim absorbed As Boolean = False
             Parallel.For(0, Me.Count, Sub(j, Ps)
                                           If i <> j AndAlso BoolSet.IsChild(Me(j), CuttoAbsorb) Then
-                                              Exflag = True
+                                              absorbed = True
                                               Ps.Stop()
                                           End If
                                       End Sub)
-            If Not Exflag Then
+            If Not absorbed Then
                 i += 1
             Else
                 Me.RemoveAt(i)
@@ -58,16 +58,16 @@ Public Class BoolSet
         Dim i As Integer = 0
         Do
             Dim CuttoAbsorb As List(Of Integer) = Me(i)
-            Dim ExFlag As Boolean = False
+            Dim absorbed As Boolean = False
             Parallel.For(i + 1, Me.Count, Sub(j, Ps)
 
                                               If BoolSet.IsChild(Me(j), CuttoAbsorb) Then
-                                                  ExFlag = True
+                                                  absorbed = True
 
                                                   Ps.Stop()
                                               End If
                                           End Sub)
-            If Not ExFlag Then
+            If Not absorbed Then
                 i += 1
             Else
                 Me.RemoveAt(i)
@@ -143,14 +143,14 @@ Public Class BoolSet
         Return B3
     End Function
     Private Shared Sub Absorb(B1 As BoolSet, vC As List(Of Integer))
-        Dim ExFlag As Boolean = False
+        Dim absorbed As Boolean = False
         Parallel.ForEach(B1, Sub(C, Ps)
                                  If BoolSet.IsChild(C, vC) Then
                                      Ps.Stop()
-                                     ExFlag = True
+                                     absorbed = True
                                  End If
                              End Sub)
-        If Not ExFlag Then
+        If Not absorbed Then
             B1.Add(vC)
         End If
     End Sub

@@ -42,17 +42,17 @@ Partial Public Class CutFinder
                 vEvent.Cutset.Absorb()
             Case GateType.表决门
                 'C(N,K)方式求解(OK)
-                Dim [iN] As Integer = vChildEvents.Count
-                Dim num([iN] - 1) As Integer
-                Dim result([iN] - 1) As Integer
+                Dim childCount As Integer = vChildEvents.Count
+                Dim childIds(childCount - 1) As Integer
+                Dim result(childCount - 1) As Integer
                 For i As Integer = 0 To vChildEvents.Count - 1
-                    num(i) = vChildEvents(i).ID
+                    childIds(i) = vChildEvents(i).ID
                 Next
                 ' K must lie between 1 and the child count. Otherwise this yields no groups or
                 ' indexes result(-1).
-                Dim Cutsets As List(Of List(Of Integer)) = getKN(num, 0, result, vEvent.K, vEvent.K)
+                Dim groups As List(Of List(Of Integer)) = getKN(childIds, 0, result, vEvent.K, vEvent.K)
                 vEvent.Cutset = New BoolSet
-                For Each vItem As List(Of Integer) In Cutsets
+                For Each vItem As List(Of Integer) In groups
                     Dim vCutTempSet As New BoolSet(mFTA.FTObject.getEvent(vItem(0)).Cutset)
                     For i As Integer = 1 To vItem.Count - 1
                         vCutTempSet = vCutTempSet * mFTA.FTObject.getEvent(vItem(i)).Cutset

@@ -20,11 +20,11 @@ Public Class FT
         ' Load replaces the whole list and keeps the XML element order, so Events(0) is the first
         ' saved event.
         Events.Clear()
-        Dim ftElement As FTEvent
+        Dim vEvent As FTEvent
         For Each x As XElement In element.Elements()
-            ftElement = New FTEvent
-            ftElement.Load(x)
-            Events.Add(ftElement)
+            vEvent = New FTEvent
+            vEvent.Load(x)
+            Events.Add(vEvent)
         Next
     End Sub
 
