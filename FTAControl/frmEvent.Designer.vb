@@ -42,9 +42,9 @@ Partial Class frmEvent
         Me.pankn = New System.Windows.Forms.Panel()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.txtk = New System.Windows.Forms.TextBox()
-        Me.panConditon = New System.Windows.Forms.Panel()
+        Me.panCondition = New System.Windows.Forms.Panel()
         Me.txtConditionCom = New System.Windows.Forms.TextBox()
-        Me.txtCoditionProb = New System.Windows.Forms.TextBox()
+        Me.txtConditionProb = New System.Windows.Forms.TextBox()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.txtConditionName = New System.Windows.Forms.TextBox()
@@ -54,7 +54,7 @@ Partial Class frmEvent
         Me.TabPage2.SuspendLayout()
         Me.panTransfer.SuspendLayout()
         Me.pankn.SuspendLayout()
-        Me.panConditon.SuspendLayout()
+        Me.panCondition.SuspendLayout()
         Me.SuspendLayout()
         '
         'Label1
@@ -190,7 +190,7 @@ Partial Class frmEvent
         '
         Me.TabPage2.Controls.Add(Me.panTransfer)
         Me.TabPage2.Controls.Add(Me.pankn)
-        Me.TabPage2.Controls.Add(Me.panConditon)
+        Me.TabPage2.Controls.Add(Me.panCondition)
         Me.TabPage2.Location = New System.Drawing.Point(4, 22)
         Me.TabPage2.Margin = New System.Windows.Forms.Padding(0)
         Me.TabPage2.Name = "TabPage2"
@@ -266,20 +266,20 @@ Partial Class frmEvent
         Me.txtk.Size = New System.Drawing.Size(325, 21)
         Me.txtk.TabIndex = 1
         '
-        'panConditon
+        'panCondition
         '
-        Me.panConditon.Controls.Add(Me.txtConditionCom)
-        Me.panConditon.Controls.Add(Me.txtCoditionProb)
-        Me.panConditon.Controls.Add(Me.Label5)
-        Me.panConditon.Controls.Add(Me.Label6)
-        Me.panConditon.Controls.Add(Me.txtConditionName)
-        Me.panConditon.Controls.Add(Me.Label7)
-        Me.panConditon.Dock = System.Windows.Forms.DockStyle.Top
-        Me.panConditon.Location = New System.Drawing.Point(0, 0)
-        Me.panConditon.Margin = New System.Windows.Forms.Padding(0)
-        Me.panConditon.Name = "panConditon"
-        Me.panConditon.Size = New System.Drawing.Size(432, 109)
-        Me.panConditon.TabIndex = 16
+        Me.panCondition.Controls.Add(Me.txtConditionCom)
+        Me.panCondition.Controls.Add(Me.txtConditionProb)
+        Me.panCondition.Controls.Add(Me.Label5)
+        Me.panCondition.Controls.Add(Me.Label6)
+        Me.panCondition.Controls.Add(Me.txtConditionName)
+        Me.panCondition.Controls.Add(Me.Label7)
+        Me.panCondition.Dock = System.Windows.Forms.DockStyle.Top
+        Me.panCondition.Location = New System.Drawing.Point(0, 0)
+        Me.panCondition.Margin = New System.Windows.Forms.Padding(0)
+        Me.panCondition.Name = "panCondition"
+        Me.panCondition.Size = New System.Drawing.Size(432, 109)
+        Me.panCondition.TabIndex = 16
         '
         'txtConditionCom
         '
@@ -292,14 +292,14 @@ Partial Class frmEvent
         Me.txtConditionCom.Size = New System.Drawing.Size(325, 34)
         Me.txtConditionCom.TabIndex = 5
         '
-        'txtCoditionProb
+        'txtConditionProb
         '
-        Me.txtCoditionProb.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.txtConditionProb.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtCoditionProb.Location = New System.Drawing.Point(92, 44)
-        Me.txtCoditionProb.Name = "txtCoditionProb"
-        Me.txtCoditionProb.Size = New System.Drawing.Size(325, 21)
-        Me.txtCoditionProb.TabIndex = 3
+        Me.txtConditionProb.Location = New System.Drawing.Point(92, 44)
+        Me.txtConditionProb.Name = "txtConditionProb"
+        Me.txtConditionProb.Size = New System.Drawing.Size(325, 21)
+        Me.txtConditionProb.TabIndex = 3
         '
         'Label5
         '
@@ -362,8 +362,8 @@ Partial Class frmEvent
         Me.panTransfer.PerformLayout()
         Me.pankn.ResumeLayout(False)
         Me.pankn.PerformLayout()
-        Me.panConditon.ResumeLayout(False)
-        Me.panConditon.PerformLayout()
+        Me.panCondition.ResumeLayout(False)
+        Me.panCondition.PerformLayout()
         Me.ResumeLayout(False)
 
     End Sub
@@ -380,7 +380,7 @@ Partial Class frmEvent
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents txtCoditionProb As System.Windows.Forms.TextBox
+    Friend WithEvents txtConditionProb As System.Windows.Forms.TextBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents Label7 As System.Windows.Forms.Label
     Friend WithEvents txtConditionCom As System.Windows.Forms.TextBox
@@ -389,7 +389,7 @@ Partial Class frmEvent
     Friend WithEvents pankn As System.Windows.Forms.Panel
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents txtk As System.Windows.Forms.TextBox
-    Friend WithEvents panConditon As System.Windows.Forms.Panel
+    Friend WithEvents panCondition As System.Windows.Forms.Panel
     Friend WithEvents panTransfer As System.Windows.Forms.Panel
     Friend WithEvents btnTransfer As System.Windows.Forms.Button
     Friend WithEvents Label9 As System.Windows.Forms.Label

@@ -22,27 +22,27 @@ Public Class frmEvent
             Case GateType.与门
                 Me.comGate.Text = "与门"
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case GateType.或门
                 Me.comGate.Text = "或门"
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case GateType.非门
                 Me.comGate.Text = "非门"
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case GateType.异或门
                 Me.comGate.Text = "异或门"
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case GateType.表决门
                 Me.comGate.Text = "表决门"
                 pankn.Visible = True
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
                 pankn.Dock = DockStyle.Fill
                 ' K is shown only when positive, so 0 or a negative K loads as an empty box.
@@ -52,26 +52,26 @@ Public Class frmEvent
             Case GateType.顺序与门
                 Me.comGate.Text = "顺序与门"
                 pankn.Visible = False
-                panConditon.Visible = True
+                panCondition.Visible = True
                 panTransfer.Visible = False
-                panConditon.Dock = DockStyle.Fill
+                panCondition.Dock = DockStyle.Fill
                 txtConditionName.Text = mEvent.conditionText
                 txtConditionCom.Text = mEvent.ConditionCom
                 ' A negative ConditionProb marks "not set" (btnOK stores -1 for an empty box), so
                 ' it loads as empty.
                 If mEvent.ConditionProb >= 0 Then
-                    txtCoditionProb.Text = mEvent.ConditionProb
+                    txtConditionProb.Text = mEvent.ConditionProb
                 End If
             Case GateType.禁门
                 Me.comGate.Text = "禁门"
                 pankn.Visible = False
-                panConditon.Visible = True
+                panCondition.Visible = True
                 panTransfer.Visible = False
-                panConditon.Dock = DockStyle.Fill
+                panCondition.Dock = DockStyle.Fill
                 txtConditionName.Text = mEvent.conditionText
                 txtConditionCom.Text = mEvent.ConditionCom
                 If mEvent.ConditionProb >= 0 Then
-                    txtCoditionProb.Text = mEvent.ConditionProb
+                    txtConditionProb.Text = mEvent.ConditionProb
                 End If
             Case GateType.底事件
                 txtProb.Enabled = True
@@ -83,7 +83,7 @@ Public Class frmEvent
                     txtProb.Text = mEvent.Prob
                 End If
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
 
             ' 未指定 has no item of its own and is shown as 中间事件 (index 8), which btnOK maps back to
@@ -91,13 +91,13 @@ Public Class frmEvent
             Case GateType.未指定
                 Me.comGate.Text = "中间事件"
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case GateType.转移门
                 Me.comGate.Text = "转移门"
                 Me.txtTransfer.Text = mEvent.TranferText
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = True
                 panTransfer.Dock = DockStyle.Fill
             Case GateType.未探明事件
@@ -108,7 +108,7 @@ Public Class frmEvent
                     txtProb.Text = mEvent.Prob
                 End If
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
 
         End Select
@@ -184,8 +184,8 @@ Public Class frmEvent
                     mEvent.conditionText = txtConditionName.Text
                     ' An empty condition probability stores -1, the "not set" marker the load code
                     ' hides.
-                    If Trim(txtCoditionProb.Text).Length <> 0 Then
-                        mEvent.ConditionProb = CDbl(txtCoditionProb.Text)
+                    If Trim(txtConditionProb.Text).Length <> 0 Then
+                        mEvent.ConditionProb = CDbl(txtConditionProb.Text)
                     Else
                         mEvent.ConditionProb = -1
 
@@ -197,8 +197,8 @@ Public Class frmEvent
                     mEvent.Gate = GateType.禁门
                     mEvent.Com = txtCom.Text
                     mEvent.conditionText = txtConditionName.Text
-                    If Trim(txtCoditionProb.Text).Length <> 0 Then
-                        mEvent.ConditionProb = CDbl(txtCoditionProb.Text)
+                    If Trim(txtConditionProb.Text).Length <> 0 Then
+                        mEvent.ConditionProb = CDbl(txtConditionProb.Text)
                     Else
                         mEvent.ConditionProb = -1
 
@@ -310,8 +310,8 @@ Public Class frmEvent
                 Case 5
                     mEvent.Gate = GateType.顺序与门
                     mEvent.conditionText = txtConditionName.Text
-                    If Trim(txtCoditionProb.Text).Length <> 0 Then
-                        mEvent.ConditionProb = CDbl(txtCoditionProb.Text)
+                    If Trim(txtConditionProb.Text).Length <> 0 Then
+                        mEvent.ConditionProb = CDbl(txtConditionProb.Text)
                     Else
                         mEvent.ConditionProb = -1
                     End If
@@ -321,8 +321,8 @@ Public Class frmEvent
                 Case 6
                     mEvent.Gate = GateType.禁门
                     mEvent.conditionText = txtConditionName.Text
-                    If Trim(txtCoditionProb.Text).Length <> 0 Then
-                        mEvent.ConditionProb = CDbl(txtCoditionProb.Text)
+                    If Trim(txtConditionProb.Text).Length <> 0 Then
+                        mEvent.ConditionProb = CDbl(txtConditionProb.Text)
                     Else
                         mEvent.ConditionProb = -1
 
@@ -375,20 +375,18 @@ Public Class frmEvent
     ''' for the earlier index.
     ''' </summary>
     Private Sub comGate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comGate.SelectedIndexChanged
-        Dim node As MindFusion.Diagramming.ShapeNode
-        node = mFTA.Diagram1.FindNodeById(mEvent.ID)
         Select Case comGate.SelectedIndex
             Case 0
                 gatetext = comGate.Text
                 txtProb.Enabled = False
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case 1
                 gatetext = comGate.Text
                 txtProb.Enabled = False
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case 2
                 Dim chevents As List(Of FTEvent)
@@ -401,7 +399,7 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = False
                     pankn.Visible = False
-                    panConditon.Visible = False
+                    panCondition.Visible = False
                     panTransfer.Visible = False
                 End If
             Case 3
@@ -415,23 +413,23 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = False
                     pankn.Visible = False
-                    panConditon.Visible = False
+                    panCondition.Visible = False
                     panTransfer.Visible = False
                 End If
             Case 4
                 gatetext = comGate.Text
                 txtProb.Enabled = False
                 pankn.Visible = True
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
                 pankn.Dock = DockStyle.Fill
             Case 5
                 gatetext = comGate.Text
                 txtProb.Enabled = False
                 pankn.Visible = False
-                panConditon.Visible = True
+                panCondition.Visible = True
                 panTransfer.Visible = False
-                panConditon.Dock = DockStyle.Fill
+                panCondition.Dock = DockStyle.Fill
                 txtConditionName.Text = mEvent.conditionText
             Case 6
                 Dim chevents As List(Of FTEvent)
@@ -444,9 +442,9 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = False
                     pankn.Visible = False
-                    panConditon.Visible = True
+                    panCondition.Visible = True
                     panTransfer.Visible = False
-                    panConditon.Dock = DockStyle.Fill
+                    panCondition.Dock = DockStyle.Fill
                     txtConditionName.Text = mEvent.conditionText
                 End If
             Case 7
@@ -467,14 +465,14 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = True
                     pankn.Visible = False
-                    panConditon.Visible = False
+                    panCondition.Visible = False
                     panTransfer.Visible = False
                 End If
             Case 8
                 gatetext = comGate.Text
                 txtProb.Enabled = False
                 pankn.Visible = False
-                panConditon.Visible = False
+                panCondition.Visible = False
                 panTransfer.Visible = False
             Case 9
                 If mEvent Is mFTA.FTObject.Events(0) Then
@@ -491,7 +489,7 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = False
                     pankn.Visible = False
-                    panConditon.Visible = False
+                    panCondition.Visible = False
                     panTransfer.Visible = True
                     panTransfer.Dock = DockStyle.Fill
                 End If
@@ -510,7 +508,7 @@ Public Class frmEvent
                     gatetext = comGate.Text
                     txtProb.Enabled = True
                     pankn.Visible = False
-                    panConditon.Visible = False
+                    panCondition.Visible = False
                     panTransfer.Visible = False
                 End If
 
@@ -524,9 +522,7 @@ Public Class frmEvent
     ''' </summary>
     Private Function Valid() As Boolean
 
-        Dim oldName As String
         Dim newName As String
-        oldName = mEvent.Text
         newName = Trim(txtName.Text)
 
         ' A name of spaces only counts as empty; the trimmed text is what gets compared and
@@ -619,8 +615,8 @@ Public Class frmEvent
                             MsgBox("条件代号 " & conditionName & "已经使用了", MsgBoxStyle.Information, "警告")
                             Return False
                         Else
-                            If Trim(txtCoditionProb.Text).Length <> 0 Then
-                                If IsNumeric(txtCoditionProb.Text) = False Then
+                            If Trim(txtConditionProb.Text).Length <> 0 Then
+                                If IsNumeric(txtConditionProb.Text) = False Then
 
                                     MsgBox("请输入条件概率", MsgBoxStyle.Information, "警告")
 
@@ -629,7 +625,7 @@ Public Class frmEvent
                                 Else
                                     ' Both bounds are inclusive: 0 and 1 are accepted, -0.1 and
                                     ' 1.01 are refused.
-                                    If CDbl(txtCoditionProb.Text) < 0 Or CDbl(txtCoditionProb.Text) > 1 Then
+                                    If CDbl(txtConditionProb.Text) < 0 Or CDbl(txtConditionProb.Text) > 1 Then
                                         MsgBox("条件概率应位于[0,1]区间", MsgBoxStyle.Information, "警告")
                                         Return False
                                     End If
@@ -659,14 +655,14 @@ Public Class frmEvent
                             MsgBox("条件代号 " & conditionName & "已经使用了", MsgBoxStyle.Information, "警告")
                             Return False
                         Else
-                            If Trim(txtCoditionProb.Text).Length <> 0 Then
-                                If IsNumeric(txtCoditionProb.Text) = False Then
+                            If Trim(txtConditionProb.Text).Length <> 0 Then
+                                If IsNumeric(txtConditionProb.Text) = False Then
 
                                     MsgBox("请输入条件概率", MsgBoxStyle.Information, "警告")
 
                                     Return False
                                 Else
-                                    If CDbl(txtCoditionProb.Text) < 0 Or CDbl(txtCoditionProb.Text) > 1 Then
+                                    If CDbl(txtConditionProb.Text) < 0 Or CDbl(txtConditionProb.Text) > 1 Then
                                         MsgBox("条件概率应位于[0,1]区间", MsgBoxStyle.Information, "警告")
                                         Return False
                                     End If
@@ -705,16 +701,16 @@ Public Class frmEvent
                     ' An empty target skips the loop check.
                     If Trim(txtTransfer.Text).Length <> 0 Then
                         '检查是否存在死循环
-                        Dim tempname As String
+                        Dim oldTransfer As String
                         ' getSequence reads the target from mEvent, so the new target is written
                         ' in place first and the old one restored if it creates a loop. On success
                         ' the new target stays set.
-                        tempname = mEvent.TranferText
+                        oldTransfer = mEvent.TranferText
                         mEvent.TranferText = txtTransfer.Text
                         If mFTA.getSequence Then
                         Else
                             MsgBox("选择的转移事件导致故障树存在逻辑死循环", MsgBoxStyle.Information, "警告")
-                            mEvent.TranferText = tempname
+                            mEvent.TranferText = oldTransfer
                             Return False
                         End If
                     End If

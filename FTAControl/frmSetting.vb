@@ -23,7 +23,7 @@ Public Class frmSetting
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTextColor.Click
+    Private Sub btnTextColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTextColor.Click
         ' Starts from the diagram's colour, not the pending colour shown on the button.
         dlgColor.Color = mFTA.textcolor
         If dlgColor.ShowDialog = Windows.Forms.DialogResult.OK Then
