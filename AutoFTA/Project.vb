@@ -10,12 +10,12 @@ Public Class Project
 
     Public ReadOnly Property Shortname As String
         Get
-            Dim endName As String
-            endName = My.Computer.FileSystem.GetName(Name)
+            Dim vFileName As String
+            vFileName = My.Computer.FileSystem.GetName(Name)
             ' Name must contain ".fta" in some letter case, or n is -1 and Remove throws. For a
             ' file named 项目1.fta the result is 项目1.
-            Dim n As Integer = endName.LastIndexOf(".fta", StringComparison.CurrentCultureIgnoreCase)
-            Return endName.Remove(n)
+            Dim n As Integer = vFileName.LastIndexOf(".fta", StringComparison.CurrentCultureIgnoreCase)
+            Return vFileName.Remove(n)
         End Get
     End Property
     ''' <summary>

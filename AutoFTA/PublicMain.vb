@@ -21,13 +21,13 @@ Module PublicMain
         ' Tries 项目1, 项目2 and so on, and returns the full .fta path under Workdir for the first
         ' number that no open project and no existing file already uses.
         Dim i As Integer
-        Dim vDefauleName As String = ""
+        Dim vDefaultName As String = ""
         Dim vFullName As String
 
         i = 1
         Do While True
-            vDefauleName = "项目" & i.ToString
-            vFullName = My.Computer.FileSystem.CombinePath(Workdir, vDefauleName & ".fta")
+            vDefaultName = "项目" & i.ToString
+            vFullName = My.Computer.FileSystem.CombinePath(Workdir, vDefaultName & ".fta")
             If ContainPrjName(vFullName) Or My.Computer.FileSystem.FileExists(vFullName) Then
                 i = i + 1
             Else
@@ -44,7 +44,7 @@ Module PublicMain
     ''' </summary>
     ''' <param name="vPrjName">其文件路径</param>
     Public Function ContainPrjName(ByVal vPrjName As String) As Boolean
-        Dim endName As String
+        Dim vFullName As String
         For Each vPrj In Projects
             ' Names compare case-insensitively, so a name that differs only in letter case counts
             ' as taken.
@@ -52,8 +52,8 @@ Module PublicMain
                 Return True
             End If
         Next
-        endName = My.Computer.FileSystem.CombinePath(Workdir, vPrjName & ".fta")
-        If My.Computer.FileSystem.FileExists(endName) Then
+        vFullName = My.Computer.FileSystem.CombinePath(Workdir, vPrjName & ".fta")
+        If My.Computer.FileSystem.FileExists(vFullName) Then
             Return True
         End If
         Return False

@@ -25,7 +25,7 @@ Partial Class frmAbout
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAbout))
         Me.lblVersionType = New System.Windows.Forms.Label
         Me.txtID = New System.Windows.Forms.TextBox
-        Me.lable10 = New System.Windows.Forms.Label
+        Me.lblID = New System.Windows.Forms.Label
         Me.LinkLabel1 = New System.Windows.Forms.LinkLabel
         Me.lblVersion = New System.Windows.Forms.Label
         Me.Label1 = New System.Windows.Forms.Label
@@ -57,16 +57,16 @@ Partial Class frmAbout
         Me.txtID.Size = New System.Drawing.Size(366, 21)
         Me.txtID.TabIndex = 11
         '
-        'lable10
+        'lblID
         '
-        Me.lable10.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.lable10.AutoSize = True
-        Me.lable10.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
-        Me.lable10.Location = New System.Drawing.Point(10, 257)
-        Me.lable10.Name = "lable10"
-        Me.lable10.Size = New System.Drawing.Size(101, 12)
-        Me.lable10.TabIndex = 10
-        Me.lable10.Text = "计算机网卡地址："
+        Me.lblID.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.lblID.AutoSize = True
+        Me.lblID.Font = New System.Drawing.Font("宋体", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
+        Me.lblID.Location = New System.Drawing.Point(10, 257)
+        Me.lblID.Name = "lblID"
+        Me.lblID.Size = New System.Drawing.Size(101, 12)
+        Me.lblID.TabIndex = 10
+        Me.lblID.Text = "计算机网卡地址："
         '
         'LinkLabel1
         '
@@ -174,7 +174,7 @@ Partial Class frmAbout
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.lblVersionType)
         Me.Controls.Add(Me.txtID)
-        Me.Controls.Add(Me.lable10)
+        Me.Controls.Add(Me.lblID)
         Me.Controls.Add(Me.LinkLabel1)
         Me.Controls.Add(Me.lblVersion)
         Me.Controls.Add(Me.Label1)
@@ -198,7 +198,7 @@ Partial Class frmAbout
     End Sub
     Friend WithEvents lblVersionType As System.Windows.Forms.Label
     Friend WithEvents txtID As System.Windows.Forms.TextBox
-    Friend WithEvents lable10 As System.Windows.Forms.Label
+    Friend WithEvents lblID As System.Windows.Forms.Label
     Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
     Friend WithEvents lblVersion As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label

@@ -24,10 +24,8 @@ Public Class frmFTA
     ''' </summary>
     Public Function Save() As XElement
         Dim myXElement As Xml.Linq.XElement
-        Dim nameTmp As XName
 
-        nameTmp = XNamespace.None.GetName("frmFTA")
-        myXElement = New XElement(nameTmp)
+        myXElement = New XElement(XNamespace.None.GetName("frmFTA"))
 
         myXElement.Add(New XElement(XNamespace.None.GetName("Name"), Me.Text))
         myXElement.Add(FtaControl1.Save)
@@ -42,15 +40,15 @@ Public Class frmFTA
         Me.MdiParent = frmMain
     End Sub
 
-    Private Sub GoControl1_ContentChanged() Handles FtaControl1.ContentChanged
+    Private Sub FtaControl1_ContentChanged() Handles FtaControl1.ContentChanged
         RaiseEvent ContentChanged(Me)
     End Sub
 
-    Private Sub GoControl1_MouseRightClicked() Handles FtaControl1.MouseRightClicked
+    Private Sub FtaControl1_MouseRightClicked() Handles FtaControl1.MouseRightClicked
         RaiseEvent MouseRightClicked(Me)
     End Sub
 
-    Private Sub GoControl1_SelectionChanged() Handles FtaControl1.SelectionChanged
+    Private Sub FtaControl1_SelectionChanged() Handles FtaControl1.SelectionChanged
         RaiseEvent SelectionChange(Me)
     End Sub
 
