@@ -6,8 +6,8 @@ Public Class MCMethod
     Inherits MethodItem
 
     Public InputProbs As New Dictionary(Of Integer, Double)
-    Private InputFailureTime As New Dictionary(Of Integer, Integer)
-    Private TopFailureTime As New Dictionary(Of Integer, Integer)
+    Private InputFailureCount As New Dictionary(Of Integer, Integer)
+    Private TopFailureCount As New Dictionary(Of Integer, Integer)
 
     Public SelectEvents As New Dictionary(Of String, Boolean)
 
@@ -60,7 +60,7 @@ Public Class MCMethod
         Dim count As Integer = 0
         processors = Environment.ProcessorCount
         Dim AverageTimes As New List(Of Integer)
-        Dim Events As FTAControl.FTEvent
+        Dim vEvent As FTAControl.FTEvent
 
         ' Samples are split into one chunk per core. For example, 10000 samples on 8 cores gives 8
         ' chunks of 1250. With 10003 samples there are 8 chunks of 1250 plus a ninth chunk of 3.
@@ -84,11 +84,11 @@ Public Class MCMethod
         End If
         ' Counters restart at zero on every run and get one key per input, so the sampling loop
         ' can index them without missing keys.
-        InputFailureTime.Clear()
-        TopFailureTime.Clear()
+        InputFailureCount.Clear()
+        TopFailureCount.Clear()
         For Each j In InputProbs.Keys
-            InputFailureTime.Add(j, 0)
-            TopFailureTime.Add(j, 0)
+            InputFailureCount.Add(j, 0)
+            TopFailureCount.Add(j, 0)
         Next
         cutFinder.Execute()
         Dim n As Integer = SelectEvents.Count
@@ -99,8 +99,8 @@ Public Class MCMethod
             ' Keys(i) and Values(i) pair up by position, so SelectEvents must not change while
             ' Execute runs.
             If SelectEvents.Values(i) Then
-                Events = mFTA.FTObject.getEvent(SelectEvents.Keys(i))
-                EventProbs.Add(Events.ID, 0)
+                vEvent = mFTA.FTObject.getEvent(SelectEvents.Keys(i))
+                EventProbs.Add(vEvent.ID, 0)
             End If
         Next
 
@@ -122,20 +122,20 @@ Public Class MCMethod
                                                     For i As Integer = 0 To n - 1
                                                         If SelectEvents.Values(i) Then
                                                             cutEvent = mFTA.FTObject.getEvent(SelectEvents.Keys(i))
-                                                            ' All tasks add into EventProbs and TopFailureTime,
+                                                            ' All tasks add into EventProbs and TopFailureCount,
                                                             ' so every update to either one happens under this
                                                             ' lock.
                                                             SyncLock EventProbs
                                                                 cutSetRand = getCutSet(cutEvent.Cutset, eventRand)
                                                                 EventProbs(cutEvent.ID) = EventProbs(cutEvent.ID) + cutSetRand
-                                                                ' Only event ID 1 feeds TopFailureTime. It counts
+                                                                ' Only event ID 1 feeds TopFailureCount. It counts
                                                                 ' samples where this event and the input both
                                                                 ' failed.
                                                                 If cutEvent.ID = 1 Then
                                                                     For Each obj In InputProbs.Keys
                                                                         If cutSetRand = 1 Then
                                                                             If eventRand(obj) = 1 Then
-                                                                                TopFailureTime(obj) = TopFailureTime(obj) + 1
+                                                                                TopFailureCount(obj) = TopFailureCount(obj) + 1
                                                                             End If
                                                                         End If
 
@@ -151,10 +151,10 @@ Public Class MCMethod
                                                             Exit Sub
                                                         End If
                                                     Next
-                                                    SyncLock InputFailureTime
+                                                    SyncLock InputFailureCount
                                                         For Each obj In InputProbs.Keys
                                                             If eventRand(obj) = 1 Then
-                                                                InputFailureTime(obj) = InputFailureTime(obj) + 1
+                                                                InputFailureCount(obj) = InputFailureCount(obj) + 1
                                                             End If
 
                                                         Next
@@ -181,19 +181,19 @@ Public Class MCMethod
             For Each obj In InputProbs.Keys
                 ' This is the share of samples with this input failed in which event 1 also failed. It
                 ' is never above 1. An input that never failed gives 0/0, which is NaN.
-                StruSens.Add(obj, TopFailureTime(obj) / InputFailureTime(obj))
+                StruSens.Add(obj, TopFailureCount(obj) / InputFailureCount(obj))
 
                 ' This must run before the normalising loop below, while EventProbs(1) is still a raw
                 ' hit count.
-                ProbSens.Add(obj, TopFailureTime(obj) / EventProbs(1))
+                ProbSens.Add(obj, TopFailureCount(obj) / EventProbs(1))
             Next
         End If
         For i As Integer = 0 To n - 1
             If SelectEvents.Values(i) Then
-                Events = mFTA.FTObject.getEvent(SelectEvents.Keys(i))
+                vEvent = mFTA.FTObject.getEvent(SelectEvents.Keys(i))
                 ' Hits divided by samples gives the estimate. For example, 37 hits in 10000
                 ' samples gives 0.0037.
-                EventProbs(Events.ID) = EventProbs(Events.ID) / Times
+                EventProbs(vEvent.ID) = EventProbs(vEvent.ID) / Times
             End If
         Next
         mContainResult = True

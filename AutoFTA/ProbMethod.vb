@@ -127,20 +127,20 @@ Partial Public Class ProbMethod
         For i = 0 To mFTA.Sequence.Count - 1
             Dim vevent = mFTA.FTObject.getEvent(mFTA.Sequence(i))
             If mIndependentMiddles.Contains(mFTA.Sequence(i)) Then
-                Dim pos As Double
+                Dim middleProb As Double
                 If Algorithm = 0 Then
                     Dim TmpNode = New Node(vevent.CutSetBak)
                     TmpNode.Shannon()
-                    pos = TmpNode.getProb(vInputProbs)
+                    middleProb = TmpNode.getProb(vInputProbs)
                 Else
-                    pos = getProb2(vevent.CutSetBak, vInputProbs)
+                    middleProb = getProb2(vevent.CutSetBak, vInputProbs)
                 End If
 
 
                 If vInputProbs.ContainsKey(vevent.ID) Then
-                    vInputProbs(vevent.ID) = pos
+                    vInputProbs(vevent.ID) = middleProb
                 Else
-                    vInputProbs.Add(vevent.ID, pos)
+                    vInputProbs.Add(vevent.ID, middleProb)
                 End If
             End If
         Next
@@ -314,29 +314,29 @@ Partial Public Class ProbMethod
     ''' </summary>
     Private Sub getStrucSens()
         StruSens = New Dictionary(Of Integer, Double)
-        Dim tmp As Integer
+        Dim eventID As Integer
         Dim count = InputProbs.Count
         Dim deltaS As Double
-        Dim pos As Double
-        Dim vInputProbs1 = New Dictionary(Of Integer, Double)()
+        Dim topProb As Double
+        Dim vInputProbs = New Dictionary(Of Integer, Double)()
         For j = 0 To count - 1
-            tmp = InputProbs.Keys(j)
-            vInputProbs1.Add(tmp, 0.5)
+            eventID = InputProbs.Keys(j)
+            vInputProbs.Add(eventID, 0.5)
         Next
         TopNode.ResetVisited(TopNode)
-        getIndependentMiddleProbs(vInputProbs1)
+        getIndependentMiddleProbs(vInputProbs)
         ' Needs TopNode, which Execute builds only when Algorithm is 0.
-        Dim prob1 = TopNode.getProb(vInputProbs1)
+        Dim prob1 = TopNode.getProb(vInputProbs)
         For j = 0 To count - 1
-            tmp = vInputProbs1.Keys(j)
-            vInputProbs1(tmp) = 0.5 * (1 + (Delta))
+            eventID = vInputProbs.Keys(j)
+            vInputProbs(eventID) = 0.5 * (1 + (Delta))
             TopNode.ResetVisited(TopNode)
-            getIndependentMiddleProbs(vInputProbs1)
-            pos = TopNode.getProb(vInputProbs1)
-            deltaS = (pos - prob1) / (Delta * 0.5)
-            StruSens.Add(tmp, deltaS)
+            getIndependentMiddleProbs(vInputProbs)
+            topProb = TopNode.getProb(vInputProbs)
+            deltaS = (topProb - prob1) / (Delta * 0.5)
+            StruSens.Add(eventID, deltaS)
             ' Reset so each input is measured alone against prob1.
-            vInputProbs1(tmp) = 0.5
+            vInputProbs(eventID) = 0.5
             If Cancel Then
                 StruSens.Clear()
                 Exit Sub
@@ -348,9 +348,9 @@ Partial Public Class ProbMethod
     ''' </summary>
     Private Sub getStrucSens1()
         StruSens = New Dictionary(Of Integer, Double)
-        Dim tmp As Integer
+        Dim eventID As Integer
         Dim deltaS As Double
-        Dim pos As Double
+        Dim topProb As Double
 
 
         Dim vInputProbs As New Dictionary(Of Integer, Double)
@@ -365,13 +365,13 @@ Partial Public Class ProbMethod
         Dim prob1 = getProb2(vCutsets, vInputProbs)
 
         For i = 0 To vInputListCount - 1
-            tmp = vInputProbs.Keys(i)
-            vInputProbs(tmp) = 0.5 * (1 + (Delta))
+            eventID = vInputProbs.Keys(i)
+            vInputProbs(eventID) = 0.5 * (1 + (Delta))
             getIndependentMiddleProbs(vInputProbs)
-            pos = getProb2(vCutsets, vInputProbs)
-            deltaS = (pos - prob1) / (Delta * 0.5)
-            StruSens.Add(tmp, deltaS)
-            vInputProbs(tmp) = 0.5
+            topProb = getProb2(vCutsets, vInputProbs)
+            deltaS = (topProb - prob1) / (Delta * 0.5)
+            StruSens.Add(eventID, deltaS)
+            vInputProbs(eventID) = 0.5
             If Cancel Then
                 StruSens.Clear()
                 Exit Sub
@@ -387,45 +387,45 @@ Partial Public Class ProbMethod
     Private Sub getProbSens()
         ProbSens = New Dictionary(Of Integer, Double)
         ProbSensRel = New Dictionary(Of Integer, Double)
-        Dim tmp As Integer
-        Dim pos As Double
+        Dim eventID As Integer
+        Dim topProb As Double
         Dim vdeltaP As Double
         Dim rdeltaP As Double
         Dim vInputProbs As New Dictionary(Of Integer, Double)(InputProbs)
         Dim count = vInputProbs.Count
         For j = 0 To count - 1
-            tmp = vInputProbs.Keys(j)
-            Dim inputP As Double = vInputProbs(tmp)
+            eventID = vInputProbs.Keys(j)
+            Dim inputP As Double = vInputProbs(eventID)
 
             If inputP = 0 Then
-                vInputProbs(tmp) = Delta
+                vInputProbs(eventID) = Delta
                 getIndependentMiddleProbs(vInputProbs)
                 TopNode.ResetVisited(TopNode)
-                pos = TopNode.getProb(vInputProbs)
-                vdeltaP = (pos - Prob) / (Delta)
-                ProbSens.Add(tmp, vdeltaP)
+                topProb = TopNode.getProb(vInputProbs)
+                vdeltaP = (topProb - Prob) / (Delta)
+                ProbSens.Add(eventID, vdeltaP)
             ElseIf inputP = 1 Then
-                vInputProbs(tmp) = 1 - Delta
+                vInputProbs(eventID) = 1 - Delta
                 getIndependentMiddleProbs(vInputProbs)
                 TopNode.ResetVisited(TopNode)
-                pos = TopNode.getProb(vInputProbs)
-                vdeltaP = (Prob - pos) / Delta
+                topProb = TopNode.getProb(vInputProbs)
+                vdeltaP = (Prob - topProb) / Delta
                 rdeltaP = inputP / Prob * vdeltaP
-                ProbSens.Add(tmp, vdeltaP)
+                ProbSens.Add(eventID, vdeltaP)
             Else
-                vInputProbs(tmp) = inputP * (1 - Delta)
+                vInputProbs(eventID) = inputP * (1 - Delta)
                 getIndependentMiddleProbs(vInputProbs)
                 TopNode.ResetVisited(TopNode)
-                pos = TopNode.getProb(vInputProbs)
-                vdeltaP = (Prob - pos) / (Delta * inputP)
-                ProbSens.Add(tmp, vdeltaP)
+                topProb = TopNode.getProb(vInputProbs)
+                vdeltaP = (Prob - topProb) / (Delta * inputP)
+                ProbSens.Add(eventID, vdeltaP)
             End If
             ' Restored before the next input, so perturbations never accumulate.
-            vInputProbs(tmp) = inputP
+            vInputProbs(eventID) = inputP
             ' Relative importance is p / Prob times the absolute value. With Prob = 0 the Double
             ' division gives NaN or infinity, not an exception.
             rdeltaP = inputP / Prob * vdeltaP
-            ProbSensRel.Add(tmp, rdeltaP)
+            ProbSensRel.Add(eventID, rdeltaP)
             If Cancel Then
                 ProbSens.Clear()
                 ProbSensRel.Clear()
@@ -440,8 +440,8 @@ Partial Public Class ProbMethod
     Private Sub getProbSens1()
         ProbSens = New Dictionary(Of Integer, Double)
         ProbSensRel = New Dictionary(Of Integer, Double)
-        Dim tmp As Integer
-        Dim pos As Double
+        Dim eventID As Integer
+        Dim topProb As Double
         Dim vdeltaP As Double
         Dim rdeltaP As Double
         Dim vInputProbs As New Dictionary(Of Integer, Double)(InputProbs)
@@ -449,31 +449,31 @@ Partial Public Class ProbMethod
         Dim vCutsets As BoolSet = mFTA.FTObject.Events(0).Cutset
 
         For i = 0 To vInputListCount - 1
-            tmp = vInputProbs.Keys(i)
-            Dim inputP As Double = vInputProbs(tmp)
+            eventID = vInputProbs.Keys(i)
+            Dim inputP As Double = vInputProbs(eventID)
             If inputP = 0 Then
-                vInputProbs(tmp) = Delta
+                vInputProbs(eventID) = Delta
                 getIndependentMiddleProbs(vInputProbs)
-                pos = getProb2(vCutsets, vInputProbs)
-                vdeltaP = (pos - Prob) / (Delta)
-                ProbSens.Add(tmp, vdeltaP)
+                topProb = getProb2(vCutsets, vInputProbs)
+                vdeltaP = (topProb - Prob) / (Delta)
+                ProbSens.Add(eventID, vdeltaP)
             ElseIf inputP = 1 Then
-                vInputProbs(tmp) = 1 - Delta
+                vInputProbs(eventID) = 1 - Delta
                 getIndependentMiddleProbs(vInputProbs)
-                pos = getProb2(vCutsets, vInputProbs)
-                vdeltaP = (Prob - pos) / (Delta)
+                topProb = getProb2(vCutsets, vInputProbs)
+                vdeltaP = (Prob - topProb) / (Delta)
                 rdeltaP = inputP / Prob * vdeltaP
-                ProbSens.Add(tmp, vdeltaP)
+                ProbSens.Add(eventID, vdeltaP)
             Else
-                vInputProbs(tmp) = inputP * (1 - Delta)
+                vInputProbs(eventID) = inputP * (1 - Delta)
                 getIndependentMiddleProbs(vInputProbs)
-                pos = getProb2(vCutsets, vInputProbs)
-                vdeltaP = (Prob - pos) / (Delta * inputP)
-                ProbSens.Add(tmp, vdeltaP)
+                topProb = getProb2(vCutsets, vInputProbs)
+                vdeltaP = (Prob - topProb) / (Delta * inputP)
+                ProbSens.Add(eventID, vdeltaP)
             End If
-            vInputProbs(tmp) = inputP
+            vInputProbs(eventID) = inputP
             rdeltaP = inputP / Prob * vdeltaP
-            ProbSensRel.Add(tmp, rdeltaP)
+            ProbSensRel.Add(eventID, rdeltaP)
             If Cancel Then
                 ProbSens.Clear()
                 ProbSensRel.Clear()
@@ -521,21 +521,21 @@ Partial Public Class ProbMethod
     ''' contributes 1 - p of its absolute value. Term [3, -5] with p3 = 0.2 and p5 = 0.1 gives 0.2 *
     ''' 0.9 = 0.18. Every ID must be a key of vObjProbs, or Item throws KeyNotFoundException.
     ''' </summary>
-    Private Function getP(ByRef vElement As BoolSet, vObjProbs As Dictionary(Of Integer, Double)) As Double
-        Dim pos As Double = 0
-        Dim m As Double
-        For Each ArrayList As List(Of Integer) In vElement
-            m = 1
-            For Each item As Integer In ArrayList
+    Private Function getP(ByRef vBoolSet As BoolSet, vObjProbs As Dictionary(Of Integer, Double)) As Double
+        Dim total As Double = 0
+        Dim termProb As Double
+        For Each term As List(Of Integer) In vBoolSet
+            termProb = 1
+            For Each item As Integer In term
                 If item > 0 Then
-                    m = m * vObjProbs.Item(item)
+                    termProb = termProb * vObjProbs.Item(item)
                 Else
-                    m = m * (1 - vObjProbs.Item(-item))
+                    termProb = termProb * (1 - vObjProbs.Item(-item))
                 End If
             Next
-            pos = pos + m
+            total = total + termProb
         Next
-        Return pos
+        Return total
     End Function
     ''' <summary>
     ''' 将一个“乘积项”按布尔方程求其正交项

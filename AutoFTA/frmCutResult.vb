@@ -18,11 +18,11 @@ Public Class frmCutResult
     ''' probability is the product of its event probabilities, e.g. 0.1 and 0.2 give 0.02.
     ''' </summary>
     Private Sub listPath()
-        Dim count As Integer = 0
+        Dim rowIndex As Integer = 0
         For Each _cut As List(Of Integer) In mMethod.CutSet
             Dim text As String = ""
             ' The product starts at 1, so an empty set shows a probability of 1 and empty text.
-            Dim sum As Double = 1
+            Dim prob As Double = 1
             For i = 0 To _cut.Count - 1
                 Dim _id As Integer = _cut.Item(i)
                 If _id > 0 Then
@@ -41,11 +41,11 @@ Public Class frmCutResult
                         End If
                     End If
                     If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
-                        ' Once sum is NaN it stays NaN, so one unknown probability blanks the
+                        ' Once prob is NaN it stays NaN, so one unknown probability blanks the
                         ' whole row.
-                        If _evt.Prob >= 0 Then sum *= _evt.Prob Else sum = Double.NaN
+                        If _evt.Prob >= 0 Then prob *= _evt.Prob Else prob = Double.NaN
                     ElseIf _evt.Gate = GateType.顺序与门 Or _evt.Gate = GateType.禁门 Then
-                        If _evt.ConditionProb >= 0 Then sum *= _evt.ConditionProb Else sum = Double.NaN
+                        If _evt.ConditionProb >= 0 Then prob *= _evt.ConditionProb Else prob = Double.NaN
                     End If
                 Else
                     ' Negative ids are looked up by their absolute value, and only basic or
@@ -65,22 +65,22 @@ Public Class frmCutResult
                         End If
                     End If
                     If _evt.Gate = GateType.底事件 Or _evt.Gate = GateType.未探明事件 Then
-                        If _evt.Prob >= 0 Then sum *= 1 - _evt.Prob Else sum = Double.NaN
+                        If _evt.Prob >= 0 Then prob *= 1 - _evt.Prob Else prob = Double.NaN
                     ElseIf _evt.Gate = GateType.顺序与门 Or _evt.Gate = GateType.禁门 Then
-                        If _evt.ConditionProb >= 0 Then sum *= 1 - _evt.ConditionProb Else sum = Double.NaN
+                        If _evt.ConditionProb >= 0 Then prob *= 1 - _evt.ConditionProb Else prob = Double.NaN
                     End If
                 End If
             Next
             ' Rows.Add returns the new row's index, which gives a 1-based row header number.
-            count = grid.Rows.Add()
-            grid.Rows(count).HeaderCell.Value = (count + 1).ToString()
-            grid.Rows(count).Cells(0).Value = text
+            rowIndex = grid.Rows.Add()
+            grid.Rows(rowIndex).HeaderCell.Value = (rowIndex + 1).ToString()
+            grid.Rows(rowIndex).Cells(0).Value = text
             ' A NaN product leaves the probability cell empty.
-            If Not Double.IsNaN(sum) Then
-                grid.Rows(count).Cells(1).Value = sum
+            If Not Double.IsNaN(prob) Then
+                grid.Rows(rowIndex).Cells(1).Value = prob
             End If
         Next
-        Label1.Text = "最小割集个数：" & CInt(mMethod.CutSet.Count)
+        Label1.Text = "最小割集个数：" & mMethod.CutSet.Count
     End Sub
 
     Private Sub grid_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grid.MouseClick

@@ -5,7 +5,7 @@ Public Class frmMCMethod
 
     Friend WithEvents mMethod As MCMethod
     Private mFTA As FTAControl.FTAControl
-    Private Sub frmProbMethod_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmMCMethod_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         '   加载窗体
         '   窗体加载时初始化窗体数据
 
@@ -99,7 +99,7 @@ Public Class frmMCMethod
             mMethod.DeleteResult()
             ' Reloading refills both grids from mMethod, which drops unsaved grid edits, and
             ' re-enables editing through Setcontrol now that no result remains.
-            frmProbMethod_Load(Me, New EventArgs)
+            frmMCMethod_Load(Me, New EventArgs)
             frmMain.closeMethodForm(mMethod)
 
         End If

@@ -42,7 +42,7 @@ Partial Class frmProbResult
         Me.CheckBox1 = New System.Windows.Forms.CheckBox()
         Me.Chart1 = New System.Windows.Forms.DataVisualization.Charting.Chart()
         Me.mnuChart = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.mnuCopyIamge = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuCopyImage = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSaveImage = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuColor = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator()
@@ -206,17 +206,17 @@ Partial Class frmProbResult
         '
         'mnuChart
         '
-        Me.mnuChart.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCopyIamge, Me.mnuSaveImage, Me.mnuColor, Me.ToolStripMenuItem2, Me.mnuShowValue})
+        Me.mnuChart.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuCopyImage, Me.mnuSaveImage, Me.mnuColor, Me.ToolStripMenuItem2, Me.mnuShowValue})
         Me.mnuChart.Name = "mnuChart"
         Me.mnuChart.Size = New System.Drawing.Size(140, 98)
         '
-        'mnuCopyIamge
+        'mnuCopyImage
         '
-        Me.mnuCopyIamge.Image = CType(resources.GetObject("mnuCopyIamge.Image"), System.Drawing.Image)
-        Me.mnuCopyIamge.Name = "mnuCopyIamge"
-        Me.mnuCopyIamge.Size = New System.Drawing.Size(139, 22)
-        Me.mnuCopyIamge.Text = "复制(&C)"
-        Me.mnuCopyIamge.ToolTipText = "复制图形到剪贴板"
+        Me.mnuCopyImage.Image = CType(resources.GetObject("mnuCopyImage.Image"), System.Drawing.Image)
+        Me.mnuCopyImage.Name = "mnuCopyImage"
+        Me.mnuCopyImage.Size = New System.Drawing.Size(139, 22)
+        Me.mnuCopyImage.Text = "复制(&C)"
+        Me.mnuCopyImage.ToolTipText = "复制图形到剪贴板"
         '
         'mnuSaveImage
         '
@@ -280,7 +280,7 @@ Partial Class frmProbResult
     Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Chart1 As System.Windows.Forms.DataVisualization.Charting.Chart
     Friend WithEvents mnuChart As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents mnuCopyIamge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCopyImage As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuSaveImage As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuColor As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator

@@ -26,7 +26,7 @@ Public Class frmProbResult
         ' SelectedIndexChanged and draws the chart or table for the current CheckBox1 state.
         comOps.Items.Clear()
         comOps.Items.Add("发生概率")
-        ' The combo index picks the routine in ComboBox1_SelectedIndexChanged. For a ProbMethod
+        ' The combo index picks the routine in comOps_SelectedIndexChanged. For a ProbMethod
         ' without IsSens only index 0 exists. For other methods indices 1 and 2 show the MCMethod
         ' StruSens and ProbSens data under these labels. Index 3 is only ever added for a
         ' ProbMethod.
@@ -52,7 +52,7 @@ Public Class frmProbResult
     ''' One handler serves both the combo and the check box. The check box picks table or chart, and
     ''' the combo index picks the measure. Index -1 matches no case, so only visibility changes.
     ''' </summary>
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comOps.SelectedIndexChanged
+    Private Sub comOps_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles comOps.SelectedIndexChanged
         If CheckBox1.Checked = False Then
             grid.Visible = False
             Chart1.Visible = True
@@ -304,11 +304,11 @@ Public Class frmProbResult
     Private Sub PlotProbSensRel()
         ' Implicit narrowing. This is reached only through combo index 3, which List adds only for
         ' a ProbMethod.
-        Dim prob As ProbMethod = mMethod
+        Dim method As ProbMethod = mMethod
 
         Dim names As New List(Of String)
         Dim values As New List(Of Double)
-        For Each kv As KeyValuePair(Of Integer, Double) In prob.ProbSensRel
+        For Each kv As KeyValuePair(Of Integer, Double) In method.ProbSensRel
             names.Add(fta.FtaControl1.FTObject.getEvent(kv.Key).Text)
             values.Add(kv.Value)
         Next
@@ -330,11 +330,11 @@ Public Class frmProbResult
     End Sub
 
     Private Sub listProbSensRel()
-        Dim prob As ProbMethod = mMethod
+        Dim method As ProbMethod = mMethod
 
         Dim names As New List(Of String)
         Dim values As New List(Of Double)
-        For Each kv As KeyValuePair(Of Integer, Double) In prob.ProbSensRel
+        For Each kv As KeyValuePair(Of Integer, Double) In method.ProbSensRel
             names.Add(fta.FtaControl1.FTObject.getEvent(kv.Key).Text)
             values.Add(kv.Value)
         Next
@@ -348,7 +348,7 @@ Public Class frmProbResult
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        ComboBox1_SelectedIndexChanged(sender, e)
+        comOps_SelectedIndexChanged(sender, e)
     End Sub
 
     ''' <summary>
@@ -365,7 +365,7 @@ Public Class frmProbResult
     End Function
 
     Private Sub Chart1_OptionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        ComboBox1_SelectedIndexChanged(sender, e)
+        comOps_SelectedIndexChanged(sender, e)
     End Sub
 
     ''' <summary>
@@ -418,7 +418,7 @@ Public Class frmProbResult
         Dim vColumn As Integer = grid.ColumnCount
         Dim vText As String
         ' False overwrites an existing file. Encoding.Default is the system ANSI code page.
-        Using rd As New StreamWriter(vFileName, False, Encoding.Default)
+        Using writer As New StreamWriter(vFileName, False, Encoding.Default)
             vText = ""
             For i As Integer = 0 To vColumn - 1
                 If (i <> vColumn - 1) Then
@@ -427,7 +427,7 @@ Public Class frmProbResult
                     vText += grid.Columns(i).HeaderText
                 End If
             Next
-            rd.WriteLine(vText)
+            writer.WriteLine(vText)
 
             For i As Integer = 0 To vCount - 1
                 vText = ""
@@ -446,7 +446,7 @@ Public Class frmProbResult
                         End If
                     End If
                 Next
-                rd.WriteLine(vText)
+                writer.WriteLine(vText)
             Next
         End Using
     End Sub
@@ -458,7 +458,7 @@ Public Class frmProbResult
         Dim vCount As Integer = grid.RowCount
         Dim vColumn As Integer = grid.ColumnCount
         Dim vText As String
-        Using rd As New StreamWriter(vFileName, False, Encoding.Default)
+        Using writer As New StreamWriter(vFileName, False, Encoding.Default)
             vText = ""
             For i As Integer = 0 To vColumn - 1
                 If (i <> vColumn - 1) Then
@@ -467,7 +467,7 @@ Public Class frmProbResult
                     vText += grid.Columns(i).HeaderText
                 End If
             Next
-            rd.WriteLine(vText)
+            writer.WriteLine(vText)
 
             For i As Integer = 0 To vCount - 1
                 vText = ""
@@ -486,7 +486,7 @@ Public Class frmProbResult
                         End If
                     End If
                 Next
-                rd.WriteLine(vText)
+                writer.WriteLine(vText)
             Next
         End Using
     End Sub
@@ -553,7 +553,7 @@ Public Class frmProbResult
     End Sub
 
     Private Sub CheckBox1_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        ComboBox1_SelectedIndexChanged(sender, e)
+        comOps_SelectedIndexChanged(sender, e)
     End Sub
 
     Private Sub mnuShowValue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowValue.Click
@@ -587,7 +587,7 @@ Public Class frmProbResult
         End If
     End Sub
 
-    Private Sub mnuCopyIamge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyIamge.Click
+    Private Sub mnuCopyIamge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyImage.Click
         ' The chart is rendered to BMP in memory and then loaded as a Bitmap. A GDI+ Bitmap built
         ' from a stream needs that stream for its whole lifetime, so it is not closed here.
         Dim ms = New IO.MemoryStream

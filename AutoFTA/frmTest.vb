@@ -21,7 +21,7 @@ Public Class frmTest
         Next
     End Sub
 
-    Private Sub comTops_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comFTA.SelectedIndexChanged
+    Private Sub comFTA_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles comFTA.SelectedIndexChanged
         Dim vfrm As frmFTA = prj.getfrmFTA(comFTA.Text)
         Dim vMethods As List(Of MethodItem) = prj.getFTAMethods(vfrm.Text)
 
@@ -38,17 +38,17 @@ Public Class frmTest
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If comFTA.Text = "" Then Exit Sub
         If comMethod.Text = "" Then Exit Sub
-        Dim vicm As ProbMethod
+        Dim vMethod As ProbMethod
         Dim vOccured As List(Of Integer) = New List(Of Integer)
         Dim vUnoccured As List(Of Integer) = New List(Of Integer)
-        vicm = prj.getMethod(comFTA.Text, comMethod.Text)
+        vMethod = prj.getMethod(comFTA.Text, comMethod.Text)
         Dim sens As Integer = If(RadioButton1.Checked, 0, If(RadioButton2.Checked, 1, If(RadioButton3.Checked, 2, -1)))
-        Dim sensValues As Dictionary(Of Integer, Double) = If(sens = 0, vicm.StruSens, If(sens = 1, vicm.ProbSens, vicm.ProbSensRel))
+        Dim sensValues As Dictionary(Of Integer, Double) = If(sens = 0, vMethod.StruSens, If(sens = 1, vMethod.ProbSens, vMethod.ProbSensRel))
         Dim fta As FTAControl.FTAControl = prj.getfrmFTA(comFTA.Text).FtaControl1
         Dim n As Integer = 0
         TextBox1.Clear()
         Do
-            Dim id As Integer = getMaxEventID(vicm, vOccured, vUnoccured, sens)
+            Dim id As Integer = getMaxEventID(vMethod, vOccured, vUnoccured, sens)
             If id = 0 Then Exit Do
             n += 1
             TextBox1.AppendText(n & "  " & fta.FTObject.getEvent(id).Text & "  " & sensValues(id) & vbCrLf)
