@@ -4,7 +4,7 @@ Imports FTAControl
 Imports MindFusion.Diagramming
 
 ''' <summary>
-''' Editing a tree with the mouse (issue 3): an FTAControl in a shown form, clicked through its
+''' Editing a tree with the mouse: an FTAControl in a shown form, clicked through its
 ''' diagram view's own mouse handling, with its dialogs and message boxes answered by Dialogs.
 ''' </summary>
 Public Class EditingTests

@@ -3,7 +3,7 @@ Imports System.Runtime.ExceptionServices
 Imports FTAControl
 
 ''' <summary>
-''' The program (issues 4, 5 and 6) through its main window, the default instance frmMain: projects
+''' The program through its main window, the default instance frmMain: projects
 ''' and trees made by its 文件 and 故障树 menus, methods by its 分析 menu with their edit dialogs
 ''' answered by Dialogs, Execute called on the test thread (its ExecuteOver then shows the result
 ''' window, as after a run from 执行).
@@ -85,7 +85,7 @@ Public Class ProgramTests
         Return fta.FTObject.Events.Select(Function(e) $"{e.ID} {e.Text} {e.Gate} {e.Prob} > " & String.Join(",", fta.getChildEvents(e.ID).Select(Function(c) c.ID))).ToList()
     End Function
 
-    ' ---- issue 4: projects, trees, names, event list, Node, MTRandom ----
+    ' ---- projects, trees, names, event list, Node, MTRandom ----
 
     <Fact>
     Public Sub SavedProject_LoadsBackWithTheSameTreesEventsAndMethod()
@@ -182,7 +182,7 @@ Public Class ProgramTests
         Assert.InRange(draws.Average(), 0.49, 0.51)
     End Sub
 
-    ' ---- issue 5: the analyses ----
+    ' ---- the analyses ----
 
     <Fact>
     Public Sub CutAnalysis_ListsX3AndX1X2WithTheirProbabilities_AndAnOrOfTwoEventsGivesTwoSets()
@@ -357,7 +357,7 @@ Public Class ProgramTests
         Next
     End Sub
 
-    ' ---- issue 6: heuristic diagnosis ----
+    ' ---- heuristic diagnosis ----
 
     <Fact>
     Public Sub Diagnosis_OrdersTheEventsByTheChosenMeasure_AndListsNothingWithoutOne()
